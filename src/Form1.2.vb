@@ -92,9 +92,9 @@ Partial Public Class Form1
         Try
             impressoraComboBox.Items.Clear()
             cbxImpressoraDelivery.Items.Clear()
-            For Each teste In PrinterSettings.InstalledPrinters
-                impressoraComboBox.Items.Add(teste)
-                cbxImpressoraDelivery.Items.Add(teste)
+            For Each impressoraInstalada In PrinterSettings.InstalledPrinters
+                impressoraComboBox.Items.Add(impressoraInstalada)
+                cbxImpressoraDelivery.Items.Add(impressoraInstalada)
             Next
             GrupoComboBox.Items.Clear()
             Dim strCon As String = "server = " & My.Settings.Local_Servidor & ";database = " & My.Settings.Nome_Banco & "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & ""

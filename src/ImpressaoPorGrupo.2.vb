@@ -12,6 +12,34 @@ Partial Module ImpressaoPorGrupo
     ''' logged, and the function always returns True, so the result cannot tell a caller whether
     ''' anything printed.
     ''' </summary>
+    Private ImpressoraDoProduto As Boolean
+
+    ''' <summary>
+    ''' With ImpressoesMultiplas = "Sim": the "Completa" tickets of ImpressaoGrupo, on each
+    ''' product's own printer (tblProduto.ImpressoraProduto) instead of its group's.
+    ''' </summary>
+    Public Function ImpressaoProdutoMesmaImpressora(codigo, NumeroAberturaCaixa_, NomeUsuario_, NomeVendedor_, ValorTotalProduto_, TipoVenda_, CodCliente_, Entregador_, SituacaoDelivery_, AtendDelivery_, EnderecoEntreg_, TaxaEntrega_, SetorEntrega_, CodigoEntregador_, ObsVenda_, MesaComanda_, NomeClienteMesa_, Data_Pedido_, Horas_)
+        ImpressoraDoProduto = True
+        Try
+            Return ImpressaoGrupo(codigo, NumeroAberturaCaixa_, NomeUsuario_, NomeVendedor_, ValorTotalProduto_, TipoVenda_, CodCliente_, Entregador_, SituacaoDelivery_, AtendDelivery_, EnderecoEntreg_, TaxaEntrega_, SetorEntrega_, CodigoEntregador_, ObsVenda_, MesaComanda_, NomeClienteMesa_, Data_Pedido_, Horas_, "")
+        Finally
+            ImpressoraDoProduto = False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' With ImpressoesMultiplas = "Sim": the "Resumida" tickets of ImpressaoGrupoSeparado, on each
+    ''' product's own printer.
+    ''' </summary>
+    Public Function ImpressaoProdutoSeparado(codigo, NumeroAberturaCaixa_, NomeUsuario_, NomeVendedor_, ValorTotalProduto_, TipoVenda_, CodCliente_, Entregador_, SituacaoDelivery_, AtendDelivery_, EnderecoEntreg_, TaxaEntrega_, SetorEntrega_, CodigoEntregador_, ObsVenda_, MesaComanda_, NomeClienteMesa_, Data_Pedido_, Horas_)
+        ImpressoraDoProduto = True
+        Try
+            Return ImpressaoGrupoSeparado(codigo, NumeroAberturaCaixa_, NomeUsuario_, NomeVendedor_, ValorTotalProduto_, TipoVenda_, CodCliente_, Entregador_, SituacaoDelivery_, AtendDelivery_, EnderecoEntreg_, TaxaEntrega_, SetorEntrega_, CodigoEntregador_, ObsVenda_, MesaComanda_, NomeClienteMesa_, Data_Pedido_, Horas_)
+        Finally
+            ImpressoraDoProduto = False
+        End Try
+    End Function
+
     Private Function ImpressaoGrupo(codigo, NumeroAberturaCaixa_, NomeUsuario_, NomeVendedor_, ValorTotalProduto_, TipoVenda_, CodCliente_, Entregador_, SituacaoDelivery_, AtendDelivery_, EnderecoEntreg_, TaxaEntrega_, SetorEntrega_, CodigoEntregador_, ObsVenda_, MesaComanda_, NomeClienteMesa_, Data_Pedido_, Horas_, HoraImpressao)
 
         Try
@@ -84,6 +112,7 @@ FROM tblGrupoProduto  (NOLOCK) a, tblProdVendido  (NOLOCK) b, tblProduto  (NOLOC
         b.CodigoProduto=c.Cod and  a.impressora > ''  and b.Impresso <> 'Sim' and b.Situacao in 
 ('Gravado','Finalizado') and (b.Idvendedor = @NomeVendedor or b.Idvendedor = '') 
 and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> '0'  "
+            If ImpressoraDoProduto Then SelC = SelC.Replace("a.Impressora,", "c.ImpressoraProduto as Impressora,").Replace("a.impressora >", "c.ImpressoraProduto >")
             Dim c2 As SqlCommand = New SqlCommand(SelC)
             c2.Connection = c1
             ' Appending "" turns Nothing into an empty string, so the parameter always has a
@@ -268,6 +297,11 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                         FiltroGrupo = GrupoProduto
                         Cliente = "b.Cod, "
                     End If
+                    ' On the product's own printer, only the items of that printer.
+                    If ImpressoraDoProduto Then
+                        Entrega = Entrega.Replace("b.Impressora", "c.ImpressoraProduto") & " and c.ImpressoraProduto = @ImpressoraProduto "
+                        Cliente = Cliente & "c.ImpressoraProduto, "
+                    End If
 
                     ' This text is placed inside a quoted SQL literal in the update below, so it
                     ' must never contain a single quote. The fixed words and the date format used
@@ -374,6 +408,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                     comando_.Parameters.AddWithValue("@Codigo", codigo & "")
                     comando_.Parameters.AddWithValue("@NomeVendedor", NomeVendedor_ & "")
                     comando_.Parameters.AddWithValue("@FiltroGrupo", FiltroGrupo & "")
+                    comando_.Parameters.AddWithValue("@ImpressoraProduto", My.Settings.ImpressoraGrupo & "")
                     Dim dataset_ As New DataSet
                     Dim dataAdapt_ As New SqlClient.SqlDataAdapter
                     ' A failed batch leaves no table, and the loop below then throws into the

@@ -34,6 +34,7 @@ FROM tblGrupoProduto  (NOLOCK) a, tblProdVendido  (NOLOCK) b, tblProduto (NOLOCK
         b.CodigoProduto=c.Cod and  a.impressora > ''  and b.Impresso <> 'Sim' and 
 b.Situacao in ('Gravado','Finalizado') and (ContadorImpressao is null or ContadorImpressao = 0) 
 and b.codigoproduto <> '0' "
+        If ImpressoraDoProduto Then sql = sql.Replace("a.impressora,", "c.ImpressoraProduto as impressora,").Replace("a.impressora >", "c.ImpressoraProduto >")
         Dim cmd As New SqlCommand(sql)
         ' The sale code always goes as a string parameter, whatever type the caller passes.
         cmd.Parameters.AddWithValue("@codigo", Convert.ToString(codigo))
@@ -94,7 +95,9 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                 and a.Situacao in ('Gravado','Finalizado'))
 "
 
+                If ImpressoraDoProduto Then sql1 = sql1.Replace("b.Cod=@CodItens", "b.Cod=@CodItens and c.ImpressoraProduto = @ImpressoraProduto")
                 Dim cmd1 As New SqlCommand(sql1)
+                cmd1.Parameters.AddWithValue("@ImpressoraProduto", My.Settings.ImpressoraGrupo & "")
                 cmd1.Parameters.AddWithValue("@codigo", Convert.ToString(codigo))
                 cmd1.Parameters.AddWithValue("@CodItens", CodItens)
                 cmd1.Parameters.AddWithValue("@Historico", opressagupo)

@@ -7,19 +7,6 @@ Imports System.Data.SqlClient
 Partial Module ImpressaoPorGrupo
 
     ''' <summary>
-    ''' ESC @ initializes the printer and resets its modes to defaults.
-    ''' </summary>
-    Public Const eClear = ChrW(27) + "@" 'Limpar
-
-    ''' <summary>
-    ''' ESC a n sets justification: 0 left, 1 centre, 2 right.
-    ''' </summary>
-    Public Const eCentre = ChrW(27) + "a" + "1"  'centralizar
-
-    Public Const eLeft = ChrW(27) + "a" + "0"  'esquerda
-    Public Const eRight = ChrW(27) + "a" + "2"
-
-    ''' <summary>
     ''' Writes the item to the group's text file, then prints it on every printer listed in
     ''' ImpressoraGrupo. The method for each printer is chosen by layoutPorDll as it stands after
     ''' SelecionarImpressora.

@@ -3,17 +3,6 @@ Imports System.IO
 
 Partial Module ImpressaoPorGrupo
 
-
-    '-Funções de Acionamento de Impressora
-    Public Const eClear As String = ChrW(27) & "@"
-    Public Const eCentre As String = ChrW(27) & "a" & ChrW(49)
-    Public Const eLeft As String = ChrW(27) & "a" & ChrW(48)
-    Public Const eRight As String = ChrW(27) & "a" & ChrW(50)
-    Public Const eCut As String = ChrW(27) & "i" & vbNewLine
-
-
-
-
     Private Sub ImpressaoPedidoNoCaixaUnitario(NomGrupo, codigo, CabecalhoPedidoUnitario, ProdutoUnitario, rodapetexto)
         Dim ModeloImpressoraCaixa As String = ""
         Dim NomeImpressoraCaixa As String = ""
