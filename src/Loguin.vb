@@ -8,6 +8,9 @@ Public Class Loguin
     End Sub
 
     Sub sair()
+        ' Closing first ends ShowDialog normally; under Mono a dialog that is only disposed
+        ' leaves the main window disabled.
+        Me.Close()
         MyBase.Dispose()
     End Sub
 

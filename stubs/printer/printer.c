@@ -19,6 +19,7 @@
 #include <stdint.h>
 #include <pthread.h>
 #include <sys/stat.h>
+#include <unistd.h>
 
 static pthread_mutex_t lock = PTHREAD_MUTEX_INITIALIZER;
 
@@ -56,12 +57,31 @@ static int find(void *h)   /* slot index of handle h, or -1 */
     return -1;
 }
 
+/* A ticket the program copied to <spool>/in/<name> just before opening this printer is the
+   printer's earlier job: it is taken onto the .prn first (renamed away so the spooler does not
+   take it too), so jobs keep the order in which they were sent. */
+static void take_pending(const char *path)
+{
+    char job[4200], taken[4300], buf[8192];
+    const char *base = strrchr(path, '/');
+    size_t n;
+    FILE *f;
+    snprintf(job, sizeof job, "%.*s/in/%s", (int)(base - path), path, base + 1);
+    job[strlen(job) - 4] = 0;   /* drop ".prn" */
+    snprintf(taken, sizeof taken, "%.*s/in/.%s.c", (int)(base - path), path, base + 1);
+    if (rename(job, taken) != 0 || !(f = fopen(taken, "rb"))) return;
+    while ((n = fread(buf, 1, sizeof buf, f)) > 0) append(path, buf, n);
+    fclose(f);
+    unlink(taken);
+}
+
 int OpenPrinterA(const char *name, void **handle, void *defaults)
 {
     char path[4096];
     int i, ok = 0;
     (void)defaults;
     if (!handle || !prn_path(name, path, sizeof path) || !append(path, "", 0)) return 0;
+    take_pending(path);
     pthread_mutex_lock(&lock);
     for (i = 0; i < SLOTS; i++)
         if (!slot[i].id) {

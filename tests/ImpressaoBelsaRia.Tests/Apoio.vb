@@ -98,7 +98,7 @@ Module Apoio
     ''' </summary>
     Public Function ComJanelas(acao As Action, Optional responder As Action(Of Form) = Nothing) As List(Of String)
         Dim mensagens As New List(Of String)
-        Dim vistas As New HashSet(Of Form)
+        Dim vistas As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
         Dim relogio As New Timer With {.Interval = 100}
         AddHandler relogio.Tick,
             Sub()
@@ -143,10 +143,15 @@ Public Class ServidorSql
 
     Public Sub New()
         Directory.CreateDirectory(dados)
-        Dim esquema As Process = Rodar("dotnet", $"""{Programa}"" --data ""{dados}"" --database BelsaRia --script ""{Path.Combine(Raiz, "db", "schema.sql")}""")
+        CriarBanco("BelsaRia")
+        Iniciar()
+    End Sub
+
+    ''' <summary>A database made from db/schema.sql by the stand-in's script mode.</summary>
+    Public Sub CriarBanco(nome As String)
+        Dim esquema As Process = Rodar("dotnet", $"""{Programa}"" --data ""{dados}"" --database {nome} --script ""{Path.Combine(Raiz, "db", "schema.sql")}""")
         esquema.WaitForExit()
         If esquema.ExitCode <> 0 Then Throw New InvalidOperationException(esquema.StandardError.ReadToEnd())
-        Iniciar()
     End Sub
 
     Public Sub Iniciar()
@@ -169,6 +174,11 @@ Public Class ServidorSql
             Return $"server=127.0.0.1,{Porta};database=BelsaRia;uid=sa;pwd=belsaria"
         End Get
     End Property
+
+    ''' <summary>The README's sample shop (db/exemplo-loja.sql) for this computer.</summary>
+    Public Sub CarregarLoja()
+        Executar(File.ReadAllText(Path.Combine(Raiz, "db", "exemplo-loja.sql")).Replace("NOME_DO_PC", Environment.MachineName))
+    End Sub
 
     Public Sub Executar(sql As String)
         Using con As New SqlConnection(Conexao), cmd As New SqlCommand(sql, con)

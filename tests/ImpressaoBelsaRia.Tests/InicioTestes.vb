@@ -1,13 +1,20 @@
-''' <summary>Start-up of the main window, the support login and the Falhas tab.</summary>
+''' <summary>
+''' Start-up of the main window against the sample shop, reconnection, polling, the support login,
+''' the Banco de Dados tab and the failure log.
+''' </summary>
 Public Class InicioTestes
     Implements IDisposable
 
+    Private ReadOnly banco As New ServidorSql()
+
     Public Sub New()
         NovaPasta()
+        banco.CarregarLoja()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         ImpressaoBelsaRia.My.MyProject.Forms.Form1 = Nothing
+        banco.Dispose()
     End Sub
 
     Private Shared Sub Entrar(usuario As String, senha As String, janela As Form)
@@ -21,33 +28,126 @@ Public Class InicioTestes
             End Sub))
     End Sub
 
-    <Fact>
-    Public Sub SemBancoOInicioMostraDesconectadoEAsOrientacoes()
-        Principal.Show()
+    Private Shared Function Tique() As Object
+        Return Clicar(Principal, "ConferirPedido_Tick")
+    End Function
 
-        Assert.True(Principal.Visible)
-        Assert.Equal("Desconectado", Principal.lblConexao.Text)
+    <Fact>
+    Public Sub OInicioConectaELeAConfiguracaoDaLoja()
+        Dim mensagens = ComJanelas(Sub() Principal.Show())
+
+        Assert.Empty(mensagens)
+        Assert.Equal("Conectado", Principal.lblConexao.Text)
+        Assert.Equal("Restaurante Belsa Ria Ltda - 12.345.678/0001-90", Principal.lblRasaoEmpresa.Text)
+        Assert.Equal({"Bar", "Cozinha"}, Principal.GrupoComboBox.Items.Cast(Of String)())
         Assert.StartsWith("ORIENTAÇÕES:", Principal.txtOrientacao.Text)
-        Assert.False(Principal.TabControl1.Enabled)
+        Assert.Contains("UsarTaxaServico: Não", Principal.txtInformacoes.Text)
+        Assert.Contains("Impressora Caixa:spool/in/caixa", Principal.lblimpressoraPedidos.Text)
+        Assert.Equal("Tipo de impressão: Completa", Principal.lblTipoImpresssao.Text)
+        Assert.Equal("", Principal.txtFalhas.Text)
+        ' Loaded from tblCadastroCaixa, tblConfiguracaoGeral, tblcabecalhorodape, tblConfiguracaoTerminal, and saved.
+        Configuracao.Reload()
+        Assert.Equal("001", Configuracao.NumCadCaixa)
+        Assert.Equal("1", Configuracao.Vias_Impressao_Grupo)
+        Assert.Equal("Restaurante Belsa Ria", Configuracao.Cabecalho_Sistema)
+        Assert.Equal("spool/in/caixa", Configuracao.CaminhoImprCaixa)
+        Assert.Equal("Grupo", Configuracao.Impressao_Por_Grupo_ou_Impressora)
+    End Sub
+
+    <Fact>
+    Public Sub SemCaixaCadastradoPedeOCadastro()
+        banco.Executar("delete from tblCadastroCaixa")
+
+        Dim mensagens = ComJanelas(Sub() Principal.Show())
+
+        Assert.Equal({"Ainda não cadastrado o numero caixa desse terminal, por favor cadastre pois será necessário!"}, mensagens)
+        Assert.Equal("Conectado", Principal.lblConexao.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SemBancoMostraDesconectadoEReconectaQuandoEleVolta()
+        banco.Parar()
+        Principal.Show()
+        Assert.Equal("Desconectado", Principal.lblConexao.Text)
+
+        banco.Iniciar()
+        Tique()
+
+        Assert.Equal("Conectado", Principal.lblConexao.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ConectadoOTimerBuscaOsPedidosSemParar()
+        Principal.Show()
+        Dim pontos As New HashSet(Of String)
+        For i As Integer = 1 To 4
+            Tique()
+            pontos.Add(Principal.lblOperacao.Text)
+            Threading.Thread.Sleep(300)
+        Next
+
+        Assert.Equal("Busca Sim", Principal.lblWhere.Text)
+        Assert.True(pontos.Count >= 3)
+        ' One poll on this thread, so its failure log is the window's.
+        ImpressaoBelsaRia.PesaquisarImpressaoGrupoPendente.Buscar_Itens_ComandaMesaPDV()
+        Assert.Equal("", Principal.txtFalhas.Text)
     End Sub
 
     <Fact>
     Public Sub OLoginDeSuporteComASenhaDoDiaLiberaAsAbas()
+        Principal.Show()
         Dim mensagens = ComJanelas(Sub() Clicar(Principal, "PictureBox1_Click"),
                                    Sub(janela) Entrar("suporte", Now.ToString("ddMM"), janela))
 
         Assert.Empty(mensagens)
         Assert.True(Principal.TabControl1.Enabled)
+        Assert.True(Principal.Enabled)
         Assert.Equal("Parado", Principal.lblConexao.Text)
     End Sub
 
     <Fact>
     Public Sub UmaSenhaErradaAvisaEMantemAsAbasFechadas()
+        Principal.Show()
         Dim mensagens = ComJanelas(Sub() Clicar(Principal, "PictureBox1_Click"),
                                    Sub(janela) Entrar("suporte", Now.AddDays(1).ToString("ddMM"), janela))
 
         Assert.Equal({"Usuario ou Senha esta errado!"}, mensagens)
         Assert.False(Principal.TabControl1.Enabled)
+        Assert.True(Principal.Enabled)
+        Assert.Equal("Conectado", Principal.lblConexao.Text)
+    End Sub
+
+    <Fact>
+    Public Sub TestarOBancoAvisaSoQuandoEleExiste()
+        Principal.Show()
+
+        Assert.Equal({"Conexão Com Banco LocalBelsaRia realizada com sucesso!"}, ComJanelas(Sub() Clicar(Principal, "btnTestar_Local_Click")))
+        Principal.txtBancoLocal.Text = "NaoExiste"
+        Assert.Empty(ComJanelas(Sub() Clicar(Principal, "btnTestar_Local_Click")))
+    End Sub
+
+    <Fact>
+    Public Sub GravarOBancoSalvaEReconectaAoSairDaConfiguracao()
+        Principal.Show()
+        ComJanelas(Sub() Clicar(Principal, "PictureBox1_Click"), Sub(janela) Entrar("suporte", Now.ToString("ddMM"), janela))
+        banco.CriarBanco("Filial")
+        banco.Executar("insert into Filial.dbo.tblCadastroCaixa (NumCadCaixa, NumeroPcTerminal) values ('7', '" & Environment.MachineName & "')")
+        Principal.txtBancoLocal.Text = "Filial"
+        Principal.cbxLimiteTempo.Checked = True
+        Principal.cbxTipoBusca.Text = "Where"
+
+        Assert.Equal({"Banco gravado com sucesso!"}, ComJanelas(Sub() Clicar(Principal, "btnGravar_Local_Click")))
+        Configuracao.Reload()
+        Assert.Equal("Filial", Configuracao.Nome_Banco)
+        Assert.Equal("s", Configuracao.Reiniciar_6_Horas)
+        Assert.Equal("Where", Configuracao.TipoBuscaWhereTempo)
+
+        Clicar(Principal, "PictureBox1_Click")
+        Assert.Equal("Desconectado", Principal.lblConexao.Text)
+        Assert.False(Principal.TabControl1.Enabled)
+        Tique()
+        Assert.Equal("Conectado", Principal.lblConexao.Text)
+        Assert.Equal("007", Configuracao.NumCadCaixa)
     End Sub
 
     <Fact>

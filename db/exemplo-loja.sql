@@ -1,0 +1,24 @@
+-- What a shop has before its first sale, for the terminal NOME_DO_PC (this computer's name).
+-- README: sed "s/NOME_DO_PC/$(hostname)/g" db/exemplo-loja.sql > run/loja.sql, then run it with the
+-- SQL Server stand-in's --script mode.
+insert into tblDadosEmpresa (CodigoEmpresa, RasaoSocial, CnpjEmpresa) values (1, 'Restaurante Belsa Ria Ltda', '12.345.678/0001-90')
+insert into tblCadastroCaixa (NumCadCaixa, NumeroPcTerminal, NomePc, DataHoraAtualizacao) values ('1', 'NOME_DO_PC', 'NOME_DO_PC', getdate())
+insert into tblConfiguracaoTerminal (CodigoTerminal, NomePcTerminal, ModeloImpressoraSat, CaminhoImprCaixa, tipoImpressaoGrupo, ImpEntregaC_S_Format, UsarTaxaServicoTerminal)
+values ('1', 'NOME_DO_PC', 'Padrão', 'spool/in/caixa', 'Completa', 'Formatado', 'Não')
+insert into tblImpressoras (DescricaoImpressora, CaminhoImpressora, orientacao, tamanho, IdComputador) values ('ImpressoraCaixa', 'spool/in/caixa', 'Esquerda', 'P', 'NOME_DO_PC')
+insert into tblImpressoras (DescricaoImpressora, CaminhoImpressora, orientacao, tamanho, IdComputador) values ('ImpressoraSat', 'spool/in/caixa', 'Esquerda', 'P', 'NOME_DO_PC')
+insert into tblcabecalhorodape (Cabecalho, Rodape) values ('Restaurante Belsa Ria', 'Obrigado pela preferência!')
+insert into tblAberturaCaixa (NumeroCaixa, DataAbertura) values (1, getdate())
+insert into tblConfiguracaoApp (Descricao, Definicao) values ('tipoImpressaoGrupo', 'Completa')
+insert into tblConfiguracaoGeral (Descricao, Definicao) values ('PermitirImpressaoProdutos', 'Sim')
+insert into tblConfiguracaoGeral (Descricao, Definicao) values ('Vias_Impressao_Grupo', '1')
+insert into tblConfiguracaoGeral (Descricao, Definicao) values ('Vias_Impressao_Delivery', '1')
+insert into tblConfiguracaoGeral (Descricao, Definicao) values ('SaltosImpressaoPedidos', '3')
+insert into tblConfiguracaoGeral (Descricao, Definicao) values ('TempoEsperaEntreImpressoesPedido', '1000')
+-- Product groups with their printers (a '|' list of printers with a '|' list of models), then products.
+insert into tblGrupoProduto (GrupoPrduto, Impressora, ModeloImpressora) values ('Cozinha', 'spool/in/cozinha', 'Padrão')
+insert into tblGrupoProduto (GrupoPrduto, Impressora, ModeloImpressora) values ('Bar', 'spool/in/bar', 'Epson T20')
+insert into tblProduto (DescricaoProduto, GrupoProduto, TipoProduto) values ('X-Burguer', 1, 'Produzido')
+insert into tblProduto (DescricaoProduto, GrupoProduto, TipoProduto) values ('Batata frita', 1, 'Produzido')
+insert into tblProduto (DescricaoProduto, GrupoProduto, TipoProduto) values ('Suco de laranja', 2, 'Produzido')
+insert into tblProduto (DescricaoProduto, GrupoProduto, TipoProduto) values ('Cerveja', 2, 'Revenda')
