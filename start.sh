@@ -13,6 +13,8 @@ fi
 ./build.sh
 mkdir -p run/data run/spool
 export BELSARIA_SPOOL="$PWD/run/spool"
+# The shop's Windows runs in Portuguese (Brazil); the program converts dates and numbers with it.
+export LANG=pt_BR.UTF-8
 stubs/printer/cups cozinha bar
 stubs/printer/spooler & spooler=$!
 sqlserver="dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll"

@@ -4,5 +4,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 ./build.sh
+# The program converts dates and numbers with the shop's culture, Portuguese (Brazil).
+export LANG=pt_BR.UTF-8 DOTNET_CLI_UI_LANGUAGE=en
 stubs/printer/cups
 xvfb-run -a dotnet test tests/ImpressaoBelsaRia.Tests --no-build "$@"

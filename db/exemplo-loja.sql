@@ -15,10 +15,16 @@ insert into tblConfiguracaoGeral (Descricao, Definicao) values ('Vias_Impressao_
 insert into tblConfiguracaoGeral (Descricao, Definicao) values ('Vias_Impressao_Delivery', '1')
 insert into tblConfiguracaoGeral (Descricao, Definicao) values ('SaltosImpressaoPedidos', '3')
 insert into tblConfiguracaoGeral (Descricao, Definicao) values ('TempoEsperaEntreImpressoesPedido', '1000')
--- Product groups with their printers (a '|' list of printers with a '|' list of models), then products.
+-- Product groups with their printers (a '|' list of printers with a '|' list of models), one per
+-- model family: File.Copy with blank lines (Padrão), File.Copy with the ESC/POS cut (Epson T20),
+-- Bematech MP2032 calls, Daruma framework; then products.
 insert into tblGrupoProduto (GrupoPrduto, Impressora, ModeloImpressora) values ('Cozinha', 'spool/in/cozinha', 'Padrão')
 insert into tblGrupoProduto (GrupoPrduto, Impressora, ModeloImpressora) values ('Bar', 'spool/in/bar', 'Epson T20')
+insert into tblGrupoProduto (GrupoPrduto, Impressora, ModeloImpressora) values ('Pizzaria', 'pizzaria', 'Bematech MP-4200')
+insert into tblGrupoProduto (GrupoPrduto, Impressora, ModeloImpressora) values ('Sobremesas', 'daruma', 'Daruma DR700')
 insert into tblProduto (DescricaoProduto, GrupoProduto, TipoProduto) values ('X-Burguer', 1, 'Produzido')
 insert into tblProduto (DescricaoProduto, GrupoProduto, TipoProduto) values ('Batata frita', 1, 'Produzido')
 insert into tblProduto (DescricaoProduto, GrupoProduto, TipoProduto) values ('Suco de laranja', 2, 'Produzido')
 insert into tblProduto (DescricaoProduto, GrupoProduto, TipoProduto) values ('Cerveja', 2, 'Revenda')
+insert into tblProduto (DescricaoProduto, GrupoProduto, TipoProduto) values ('Pizza calabresa', 3, 'Produzido')
+insert into tblProduto (DescricaoProduto, GrupoProduto, TipoProduto) values ('Pudim', 4, 'Produzido')

@@ -668,9 +668,8 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                             Else
 
                                 Try
-                                    ' "UND" prints one ticket per item line showing quantity 1,
-                                    ' whatever QuantProduto is. Contador_ is forced to 1, so
-                                    ' exactly one copy is sent.
+                                    ' "UND" prints one ticket per unit showing quantity 1, so an
+                                    ' item of quantity 3 sends three copies.
                                     If ImpressaoUnitaria.ToUpper = "UND" Then
                                         Dim Contador As Double = Qtd_
                                         Dim Qtd_12 As Double = 1
@@ -736,7 +735,7 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                                         Dim saltoProduto As String = ""
                                         contagem = 0
 
-                                        Dim Contador_ As Integer = 0
+                                        Dim Contador_ As Integer = Contador
                                         If Contador_ < 1 Then Contador_ = 1
                                         For i = 0 To Contador_ - 1 Step 1
                                             Dim Impressao_ As String = CorteUnitario & vbCrLf & ImpressaocompletaUnd1 & vbCrLf & saltoProduto

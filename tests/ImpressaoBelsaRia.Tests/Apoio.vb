@@ -64,6 +64,7 @@ Module Apoio
         Configuracao.Nome_Banco = "BelsaRia"
         Configuracao.Usuario_Banco = "sa"
         Configuracao.Senha_Banco = "belsaria"
+        PdfsNovos()
         Return pasta
     End Function
 
@@ -71,6 +72,35 @@ Module Apoio
     Public Function Impresso(nome As String) As String
         Dim arquivo As String = Path.Combine(Environment.GetEnvironmentVariable("BELSARIA_SPOOL"), nome & ".prn")
         Return If(File.Exists(arquivo), File.ReadAllText(arquivo), "")
+    End Function
+
+    Private ReadOnly PastaPdf As String = "/var/spool/cups-pdf/" & Environment.UserName
+    Private ReadOnly PdfsVistos As New HashSet(Of String)
+
+    ''' <summary>A CUPS queue (cups-pdf) named for this test, for a Windows-driver printer.</summary>
+    Public Function NovaFila() As String
+        Dim nome As String = "fila" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Rodar("lpadmin", $"-p {nome} -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_noopt.ppd -E").WaitForExit()
+        Return nome
+    End Function
+
+    ''' <summary>
+    ''' The text of each PDF that the CUPS queues made since the previous call, in job order, once
+    ''' every queued job has been turned into its file.
+    ''' </summary>
+    Public Function PdfsNovos() As List(Of String)
+        Threading.Thread.Sleep(500)
+        Do While Rodar("lpstat", "-o").StandardOutput.ReadToEnd().Trim() <> ""
+            Threading.Thread.Sleep(200)
+        Loop
+        Dim textos As New List(Of String)
+        If Not Directory.Exists(PastaPdf) Then Return textos
+        Dim novos = Directory.GetFiles(PastaPdf, "job_*.pdf").Where(Function(f) PdfsVistos.Add(f)).OrderBy(Function(f) CInt(Path.GetFileName(f).Split("_"c, "-"c)(1))).ToList()
+        For Each pdf As String In novos
+            Dim texto As Process = Rodar("pdftotext", $"-layout ""{pdf}"" -")
+            textos.Add(texto.StandardOutput.ReadToEnd())
+        Next
+        Return textos
     End Function
 
     Public Function Rodar(programa As String, argumentos As String) As Process
@@ -178,6 +208,20 @@ Public Class ServidorSql
     ''' <summary>The README's sample shop (db/exemplo-loja.sql) for this computer.</summary>
     Public Sub CarregarLoja()
         Executar(File.ReadAllText(Path.Combine(Raiz, "db", "exemplo-loja.sql")).Replace("NOME_DO_PC", Environment.MachineName))
+    End Sub
+
+    Public Shared ReadOnly Produtos As String() = {"", "X-Burguer", "Batata frita", "Suco de laranja", "Cerveja", "Pizza calabresa", "Pudim"}
+
+    ''' <summary>
+    ''' A sale of the sample shop's products (code, quantity), pending, as the sales terminal writes it.
+    ''' </summary>
+    Public Sub Vender(venda As String, mesa As String, ParamArray itens As (Produto As Integer, Quantidade As Integer)())
+        Executar($"insert into tblCupomVenda (CodigoVenda, NumeroAberturaCaixa, NomeUsuario, ValorTotalProduto, TipoVenda, StatusVenda, MesaComanda, NomeClienteMesa, ObsVenda, DataVenda, HoraVenda, PcTerminal)
+                   values ('{venda}', 1, 'Caixa', 10, 'Mesa', 'Gravado', '{mesa}', 'Ana', '', getdate(), getdate(), '{Environment.MachineName}')")
+        For i As Integer = 0 To itens.Length - 1
+            Executar($"insert into tblProdVendido (CodigoVenda, CodigoProduto, DescProduto, QuantProduto, ValorUnitario, ValorTotal, Situacao, Impresso, IdVendedor, DataHoraAtualizacao, OrdemCupom, OrdemImpressao, Obs, MesaComanda)
+                       values ('{venda}', {itens(i).Produto}, '{Produtos(itens(i).Produto)}', {itens(i).Quantidade}, 10, {itens(i).Quantidade * 10}, 'Gravado', '', '', getdate(), '{i + 1}', '1', '', '{mesa}')")
+        Next
     End Sub
 
     Public Sub Executar(sql As String)

@@ -39,7 +39,7 @@ Public Class InicioTestes
         Assert.Empty(mensagens)
         Assert.Equal("Conectado", Principal.lblConexao.Text)
         Assert.Equal("Restaurante Belsa Ria Ltda - 12.345.678/0001-90", Principal.lblRasaoEmpresa.Text)
-        Assert.Equal({"Bar", "Cozinha"}, Principal.GrupoComboBox.Items.Cast(Of String)())
+        Assert.Equal({"Bar", "Cozinha", "Pizzaria", "Sobremesas"}, Principal.GrupoComboBox.Items.Cast(Of String)())
         Assert.StartsWith("ORIENTAÇÕES:", Principal.txtOrientacao.Text)
         Assert.Contains("UsarTaxaServico: Não", Principal.txtInformacoes.Text)
         Assert.Contains("Impressora Caixa:spool/in/caixa", Principal.lblimpressoraPedidos.Text)
