@@ -15,6 +15,11 @@ insert into tblConfiguracaoGeral (Descricao, Definicao) values ('Vias_Impressao_
 insert into tblConfiguracaoGeral (Descricao, Definicao) values ('Vias_Impressao_Delivery', '1')
 insert into tblConfiguracaoGeral (Descricao, Definicao) values ('SaltosImpressaoPedidos', '3')
 insert into tblConfiguracaoGeral (Descricao, Definicao) values ('TempoEsperaEntreImpressoesPedido', '1000')
+-- Letter type, italic, underline, expanded and bold of the Bematech unit tickets' header, body and footer.
+insert into tblConfiguracaoGeral (Descricao, Definicao) values ('CabtLetraPedido', '2'), ('CabItalicoPedido', '0'), ('CabSublinhadoPedido', '0'),
+    ('CabExpandidoPedido', '1'), ('CabEnfatizadoPedido', '1'), ('CorptLetraPedido', '2'), ('CorpItalicoPedido', '0'), ('CorpSublinhadoPedido', '0'),
+    ('CorpExpandidoPedido', '0'), ('CorpEnfatizadoPedido', '0'), ('RodtLetraPedido', '1'), ('RodItalicoPedido', '0'), ('RodSublinhadoPedido', '0'),
+    ('RodExpandidoPedido', '0'), ('RodEnfatizadoPedido', '0')
 -- Product groups with their printers (a '|' list of printers with a '|' list of models), one per
 -- model family: File.Copy with blank lines (Padrão), File.Copy with the ESC/POS cut (Epson T20),
 -- Bematech MP2032 calls, Daruma framework; then products.

@@ -459,9 +459,7 @@ Partial Module ImpressaoPorGrupo
 
         If layoutPorDll_Caixa = "Bematech MP-4200" Or layoutPorDll_Caixa = "Bematech MP-2500" Or layoutPorDll_Caixa = "MP 20 CI" Or layoutPorDll_Caixa = "MP 20 MI" Or layoutPorDll_Caixa = "MP 2000 CI" Or layoutPorDll_Caixa = "MP 2000 TH" Or layoutPorDll_Caixa = "MP 2100 TH" Or layoutPorDll_Caixa = "MP 2100 TH" Or layoutPorDll_Caixa = "MP 4000 TH" Then
 
-            ' Unlike the other branches, this one passes the group printer setting and the file
-            ' path, not the terminal's caminhoImpressora.
-            If ImpressaoCupomSatMp4200.iniciarPedido(layoutPorDll_Caixa, My.Settings.ImpressoraGrupo, "", "C:\Hermes_\Impressoes_\ImpressaoGrupo" + NomGrupo + ".txt", "", "") = True Then
+            If ImpressaoCupomSatMp4200.iniciarPedido(layoutPorDll_Caixa, caminhoImpressora, "", "C:\Hermes_\Impressoes_\ImpressaoGrupo" + NomGrupo + ".txt", "", "") = True Then
 
             End If
 

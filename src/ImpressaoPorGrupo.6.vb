@@ -157,7 +157,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
 
                 Dim controlVrPRETO_BRANCO_MP4200 As Boolean
 
-                controlVrPRETO_BRANCO_MP4200 = ImpressaoCupomSatMp4200.iniciarPedidoUnitario(layoutPorDll, NomeImpressoraCaixa, CabecalhoPedidoUnitario, ProdutoUnitario, "Sim", rodapetexto)
+                controlVrPRETO_BRANCO_MP4200 = ImpressaoCupomSatMp4200.iniciarPedidoUnitario(layoutPorDll_Caixa, NomeImpressoraCaixa, CabecalhoPedidoUnitario, ProdutoUnitario, "Sim", rodapetexto)
 
                 If controlVrPRETO_BRANCO_MP4200 = True Then
                 Else
@@ -411,7 +411,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                 Call CorteDeImpressoes.SaltosImpressaoPadrao(caminhoImpressao)
                 Return True
             ElseIf ModeloImpressora = "Perto" Then
-                StartPrintGrupo(ModeloImpressora)
+                StartPrintGrupo(caminhoImpressao)
                 PrintCmdGrupo(eCut & vbLf)
                 Try
                     EndPrintGrupo()
@@ -423,7 +423,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                 Return True
 
             ElseIf ModeloImpressora = "Epson T20" Then
-                StartPrintGrupo(ModeloImpressora)
+                StartPrintGrupo(caminhoImpressao)
                 PrintCmdGrupo("     " & vbLf)
                 PrintCmdGrupo("     " & vbLf)
                 PrintCmdGrupo("     " & vbLf)
@@ -437,7 +437,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                 End Try
                 Return True
             ElseIf ModeloImpressora = "Elgin" Then
-                StartPrintGrupo(ModeloImpressora)
+                StartPrintGrupo(caminhoImpressao)
                 PrintCmdGrupo("     " & vbLf)
                 PrintCmdGrupo("     " & vbLf)
                 PrintCmdGrupo(eCut)
