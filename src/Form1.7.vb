@@ -209,23 +209,24 @@ Partial Public Class Form1
 
 
                 ' Non-numeric text throws here; the outer catch shows the error and nothing is
-                ' printed. Fractional values are rounded down.
-                PrimeiraColuna_Delivery = Int(txtPrimeiraColDelivery.Text)
-                TamanhoCabecalho_Delivery = Int(txtTamanhFonteDelivery.Text)
-                LarguraImpressao_Delivery = Int(txtLarguraDelivery.Text)
-                QuantidadeColuna_Delivery = Int(txtQtdColunaDelivery.Text)
+                ' printed. Fractional values are rounded down. These are the layout fields that
+                ' the slip's drawing (PrintDelivery_PrintPage and its helpers) reads.
+                PrimeiraColuna_ = Int(txtPrimeiraColDelivery.Text)
+                TamanhoCabecalho_ = Int(txtTamanhFonteDelivery.Text)
+                LarguraImpressao_ = Int(txtLarguraDelivery.Text)
+                QuantidadeColuna_ = Int(txtQtdColunaDelivery.Text)
 
                 ' Product fields are two points smaller than the header size read above.
-                TamCodProduto_Delivery = TamanhoCabecalho_Delivery - 2
-                TamDescProduto_Delivery = TamanhoCabecalho_Delivery - 2
-                TamObsProduto_Delivery = TamanhoCabecalho_Delivery - 2
-                TamVlrProduto_Delivery = TamanhoCabecalho_Delivery - 2
+                TamCodProduto_ = TamanhoCabecalho_ - 2
+                TamDescProduto_ = TamanhoCabecalho_ - 2
+                TamObsProduto_ = TamanhoCabecalho_ - 2
+                TamVlrProduto_ = TamanhoCabecalho_ - 2
 
-                NegCabecalho_Delivery = "s"
-                NegCodProduto_Delivery = ""
-                NegDescProduto_Delivery = "s"
-                NegObsProduto_Delivery = ""
-                NegVlrProduto_Delivery = "s"
+                NegCabecalho_ = "s"
+                NegCodProduto_ = ""
+                NegDescProduto_ = "s"
+                NegObsProduto_ = ""
+                NegVlrProduto_ = "s"
                 PrintDialog1.Document = PrintDocument1
                 TamanhoFonte = TamanhoCabecalho_
                 FonteImpressaoDelivery = New Font("Arial", TamanhoFonte, FontStyle.Bold)
@@ -242,11 +243,11 @@ Partial Public Class Form1
                 CanetaDaImpressora = New Pen(Color.Black, 1)
 
                 ' Example: width 80 gives 70, Bobina = Round(70 * 3.77) = 264 and
-                ' LarguraPapel_Delivery = 284.
-                LarguraImpressao_Delivery = LarguraImpressao_Delivery - 10
+                ' LarguraPapel_ = 284.
+                LarguraImpressao_ = LarguraImpressao_ - 10
                 ' Math.Round with zero digits sends halves to the nearest even number.
-                Bobina = Math.Round(LarguraImpressao_Delivery * 3.77, 0)
-                LarguraPapel_Delivery = Bobina + 20
+                Bobina = Math.Round(LarguraImpressao_ * 3.77, 0)
+                LarguraPapel_ = Bobina + 20
 
                 ' PaperSize takes hundredths of an inch, so the height 90000 is 900 inches.
                 Dim customPaperSize As New System.Drawing.Printing.PaperSize("personal", LarguraPapel_, 90000)
