@@ -55,7 +55,13 @@ Module Apoio
     Public Function NovaPasta() As String
         Dim pasta As String = Path.Combine(Path.GetTempPath(), "belsaria-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Path.Combine(pasta, "spool", "in"))
+        Dim anterior As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = pasta
+        If Path.GetFileName(anterior).StartsWith("belsaria-") Then Directory.Delete(anterior, True)
+        For Each fila As String In Filas
+            Rodar("lpadmin", "-x " & fila).WaitForExit()
+        Next
+        Filas.Clear()
         Environment.SetEnvironmentVariable("BELSARIA_SPOOL", Path.Combine(pasta, "spool"))
         For Each propriedade As System.Configuration.SettingsProperty In Configuracao.Properties
             Configuracao(propriedade.Name) = ""
@@ -77,10 +83,13 @@ Module Apoio
     Private ReadOnly PastaPdf As String = "/var/spool/cups-pdf/" & Environment.UserName
     Private ReadOnly PdfsVistos As New HashSet(Of String)
 
+    Private ReadOnly Filas As New List(Of String)
+
     ''' <summary>A CUPS queue (cups-pdf) named for this test, for a Windows-driver printer.</summary>
     Public Function NovaFila() As String
         Dim nome As String = "fila" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Rodar("lpadmin", $"-p {nome} -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_noopt.ppd -E").WaitForExit()
+        Filas.Add(nome)
         Return nome
     End Function
 
@@ -241,6 +250,7 @@ Public Class ServidorSql
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not processo.HasExited Then Parar()
+        Directory.Delete(dados, True)
     End Sub
 
 End Class
