@@ -57,6 +57,7 @@ Partial Class Form1
     Friend WithEvents cbxTipoBusca As System.Windows.Forms.ComboBox
     Friend WithEvents Label7 As System.Windows.Forms.Label
     Friend WithEvents btnVerImpressorasPC As System.Windows.Forms.Button
+    Friend WithEvents btnConfiguracaoTerminal As System.Windows.Forms.Button
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
     Friend WithEvents TabPage5 As System.Windows.Forms.TabPage

@@ -294,6 +294,13 @@ Partial Public Class Form1
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Opens this terminal's configuration screen, where its till number is registered.
+    ''' </summary>
+    Private Sub btnConfiguracaoTerminal_Click(sender As Object, e As EventArgs) Handles btnConfiguracaoTerminal.Click
+        FormConfiguracaoTerminal.Show()
+    End Sub
+
 #Region "Modelo Não Fiscal"
     ''' <summary>
     ''' Builds the receipt fonts. If one fails, Erro is set and the fonts after it keep their

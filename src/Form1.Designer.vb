@@ -20,6 +20,7 @@ Partial Class Form1
         Me.PictureBox3 = New System.Windows.Forms.PictureBox()
         Me.TabPage4 = New System.Windows.Forms.TabPage()
         Me.btnVerImpressorasPC = New System.Windows.Forms.Button()
+        Me.btnConfiguracaoTerminal = New System.Windows.Forms.Button()
         Me.lblimpressoraPedidos = New System.Windows.Forms.Label()
         Me.Label6 = New System.Windows.Forms.Label()
         Me.cbxTipoLinhaMp4200 = New System.Windows.Forms.ComboBox()
@@ -282,6 +283,7 @@ Partial Class Form1
         '
         Me.TabPage4.BackColor = System.Drawing.Color.Honeydew
         Me.TabPage4.Controls.Add(Me.btnVerImpressorasPC)
+        Me.TabPage4.Controls.Add(Me.btnConfiguracaoTerminal)
         Me.TabPage4.Controls.Add(Me.lblimpressoraPedidos)
         Me.TabPage4.Controls.Add(Me.Label6)
         Me.TabPage4.Controls.Add(Me.cbxTipoLinhaMp4200)
@@ -318,6 +320,15 @@ Partial Class Form1
         Me.btnVerImpressorasPC.Text = "Ver Impressoras PC"
         Me.btnVerImpressorasPC.UseVisualStyleBackColor = True
         Me.btnVerImpressorasPC.UseWaitCursor = True
+        '
+        'btnConfiguracaoTerminal
+        '
+        Me.btnConfiguracaoTerminal.Location = New System.Drawing.Point(489, 90)
+        Me.btnConfiguracaoTerminal.Name = "btnConfiguracaoTerminal"
+        Me.btnConfiguracaoTerminal.Size = New System.Drawing.Size(159, 54)
+        Me.btnConfiguracaoTerminal.TabIndex = 1146
+        Me.btnConfiguracaoTerminal.Text = "Configuração do Terminal"
+        Me.btnConfiguracaoTerminal.UseVisualStyleBackColor = True
         '
         'lblimpressoraPedidos
         '
