@@ -164,6 +164,43 @@ Module Apoio
 End Module
 
 ''' <summary>
+''' A test class with its own SQL Server stand-in holding the README's sample shop, a fresh working
+''' folder and fresh settings.
+''' </summary>
+Public MustInherit Class TesteDaLoja
+    Implements IDisposable
+
+    Protected ReadOnly banco As New ServidorSql()
+
+    Protected Sub New()
+        NovaPasta()
+        banco.CarregarLoja()
+    End Sub
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        ImpressaoBelsaRia.My.MyProject.Forms.Form1 = Nothing
+        banco.Dispose()
+    End Sub
+
+    Protected Const Corte As String = ChrW(27) & "i" & vbCrLf
+
+    ''' <summary>The main window's start-up, which loads the shop's settings.</summary>
+    Protected Shared Sub Iniciar()
+        Principal.Show()
+    End Sub
+
+    ''' <summary>One poll, as the timer's thread runs it.</summary>
+    Protected Shared Sub Buscar()
+        ImpressaoBelsaRia.PesaquisarImpressaoGrupoPendente.Buscar_Itens_ComandaMesaPDV()
+    End Sub
+
+    Protected Shared Function Vezes(texto As String, trecho As String) As Integer
+        Return (texto.Length - texto.Replace(trecho, "").Length) \ trecho.Length
+    End Function
+
+End Class
+
+''' <summary>
 ''' The SQL Server stand-in of stubs/SqlServer on the run's port, with a fresh data folder and the
 ''' database BelsaRia made from db/schema.sql. Rows go in through SqlClient, as the shop's sales
 ''' terminal writes them.

@@ -1,21 +1,13 @@
 ''' <summary>The settings tabs of the main window, through its own handlers, after the support login.</summary>
 Public Class ConfiguracoesTestes
-    Implements IDisposable
+    Inherits TesteDaLoja
 
-    Private ReadOnly banco As New ServidorSql()
     Private ReadOnly fila As String
 
     Public Sub New()
-        NovaPasta()
-        banco.CarregarLoja()
         fila = NovaFila()
         Principal.Show()
         Principal.TabControl1.Enabled = True
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        ImpressaoBelsaRia.My.MyProject.Forms.Form1 = Nothing
-        banco.Dispose()
     End Sub
 
     Private Shared Function Todos(controle As Control) As List(Of Control)

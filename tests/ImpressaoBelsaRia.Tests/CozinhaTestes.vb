@@ -3,35 +3,10 @@
 ''' it) after the start-up has loaded the sample shop's settings.
 ''' </summary>
 Public Class CozinhaTestes
-    Implements IDisposable
-
-    Private ReadOnly banco As New ServidorSql()
-    Private Const Corte As String = ChrW(27) & "i" & vbCrLf
-
-    Public Sub New()
-        NovaPasta()
-        banco.CarregarLoja()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        ImpressaoBelsaRia.My.MyProject.Forms.Form1 = Nothing
-        banco.Dispose()
-    End Sub
-
-    Private Sub Iniciar()
-        Principal.Show()
-    End Sub
-
-    Private Shared Sub Buscar()
-        ImpressaoBelsaRia.PesaquisarImpressaoGrupoPendente.Buscar_Itens_ComandaMesaPDV()
-    End Sub
+    Inherits TesteDaLoja
 
     Private Function Itens() As DataTable
         Return banco.Consultar("select DescProduto, Impresso, ContadorImpressao, Historico from tblProdVendido order by cod")
-    End Function
-
-    Private Shared Function Vezes(texto As String, trecho As String) As Integer
-        Return (texto.Length - texto.Replace(trecho, "").Length) \ trecho.Length
     End Function
 
     Private Sub AssertTodosImpressos()

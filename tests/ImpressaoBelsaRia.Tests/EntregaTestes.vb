@@ -3,23 +3,13 @@
 ''' poll as the timer's thread runs it after the start-up.
 ''' </summary>
 Public Class EntregaTestes
-    Implements IDisposable
-
-    Private ReadOnly banco As New ServidorSql()
-    Private Const Corte As String = ChrW(27) & "i" & vbCrLf
+    Inherits TesteDaLoja
 
     Public Sub New()
-        NovaPasta()
-        banco.CarregarLoja()
         banco.Executar("insert into tblCliente (NomeCliente, EnderecoCliente, NumeroCliente, BairroCliente, CidadeCliente, EstadoCliente, ObsCliente, TelefoneCliente, CelularCliente)
                         values ('João da Silva', 'Rua das Flores', '10', 'Centro', 'São Paulo', 'SP', 'Perto da praça', '3333-0000', '99999-0000')")
         Configurar("ImpressoraEntregaOpcional", "spool/in/entrega")
         Configurar("ModeloImpressoraCozinhaPedido", "Epson T20")
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        ImpressaoBelsaRia.My.MyProject.Forms.Form1 = Nothing
-        banco.Dispose()
     End Sub
 
     Private Sub Configurar(descricao As String, definicao As String)
@@ -37,20 +27,8 @@ Public Class EntregaTestes
                          values ('{venda}', 3, 'Suco de laranja', 1, 7, 7, 'Gravado', '', '', getdate(), '2', '1', '', 'Delivery - João')")
     End Sub
 
-    Private Shared Sub Iniciar()
-        Principal.Show()
-    End Sub
-
-    Private Shared Sub Buscar()
-        ImpressaoBelsaRia.PesaquisarImpressaoGrupoPendente.Buscar_Itens_ComandaMesaPDV()
-    End Sub
-
     Private Function Impressos(venda As String) As String()
         Return banco.Consultar($"select Impresso from tblProdVendido where CodigoVenda = '{venda}' order by cod").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray()
-    End Function
-
-    Private Shared Function Vezes(texto As String, trecho As String) As Integer
-        Return (texto.Length - texto.Replace(trecho, "").Length) \ trecho.Length
     End Function
 
     <Fact>

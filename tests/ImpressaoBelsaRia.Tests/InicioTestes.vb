@@ -3,19 +3,8 @@
 ''' the Banco de Dados tab and the failure log.
 ''' </summary>
 Public Class InicioTestes
-    Implements IDisposable
+    Inherits TesteDaLoja
 
-    Private ReadOnly banco As New ServidorSql()
-
-    Public Sub New()
-        NovaPasta()
-        banco.CarregarLoja()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        ImpressaoBelsaRia.My.MyProject.Forms.Form1 = Nothing
-        banco.Dispose()
-    End Sub
 
     Private Shared Sub Entrar(usuario As String, senha As String, janela As Form)
         Dim login = DirectCast(janela, ImpressaoBelsaRia.Loguin)
@@ -89,7 +78,7 @@ Public Class InicioTestes
         Assert.Equal("Busca Sim", Principal.lblWhere.Text)
         Assert.True(pontos.Count >= 3)
         ' One poll on this thread, so its failure log is the window's.
-        ImpressaoBelsaRia.PesaquisarImpressaoGrupoPendente.Buscar_Itens_ComandaMesaPDV()
+        Buscar()
         Assert.Equal("", Principal.txtFalhas.Text)
     End Sub
 

@@ -3,19 +3,8 @@
 ''' NULL in an IF, case- and trailing-space-insensitive compares, TOP 1 with ORDER BY.
 ''' </summary>
 Public Class RegrasDoBancoTestes
-    Implements IDisposable
+    Inherits TesteDaLoja
 
-    Private ReadOnly banco As New ServidorSql()
-
-    Public Sub New()
-        NovaPasta()
-        banco.CarregarLoja()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        ImpressaoBelsaRia.My.MyProject.Forms.Form1 = Nothing
-        banco.Dispose()
-    End Sub
 
     <Fact>
     Public Sub SemALinhaPermitirImpressaoProdutosOIfCaiNoElseEImprime()
@@ -23,7 +12,7 @@ Public Class RegrasDoBancoTestes
         banco.Vender("1001", "Mesa 5", (1, 1))
         Principal.Show()
 
-        ImpressaoBelsaRia.PesaquisarImpressaoGrupoPendente.Buscar_Itens_ComandaMesaPDV()
+        Buscar()
 
         Assert.Contains("Produto: X-Burguer", Impresso("cozinha"))
     End Sub
@@ -35,7 +24,7 @@ Public Class RegrasDoBancoTestes
                         update tblProdVendido set Situacao = 'FINALIZADO', DataHoraAtualizacao = '20261215 10:45:00' where CodigoProduto = 2")
         Principal.Show()
 
-        ImpressaoBelsaRia.PesaquisarImpressaoGrupoPendente.Buscar_Itens_ComandaMesaPDV()
+        Buscar()
 
         Dim cozinha = Impresso("cozinha")
         Assert.Contains("Hora: 10:45:00", cozinha)

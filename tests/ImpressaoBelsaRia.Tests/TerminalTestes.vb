@@ -3,19 +3,12 @@
 ''' own handlers.
 ''' </summary>
 Public Class TerminalTestes
-    Implements IDisposable
+    Inherits TesteDaLoja
 
-    Private ReadOnly banco As New ServidorSql()
 
-    Public Sub New()
-        NovaPasta()
-        banco.CarregarLoja()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         ImpressaoBelsaRia.My.MyProject.Forms.FormConfiguracaoTerminal = Nothing
-        ImpressaoBelsaRia.My.MyProject.Forms.Form1 = Nothing
-        banco.Dispose()
+        MyBase.Dispose()
     End Sub
 
     ''' <summary>Starts the main window, unlocks its tabs and opens the terminal screen from them.</summary>
