@@ -311,13 +311,19 @@ Public Class Engine
         SchemaChanged()
     End Sub
 
+    ''' <summary>The SQLite command of a translated statement, with its variables bound.</summary>
+    Private Function Comando(db As String, c As Compiled, vars As Func(Of String, Object)) As SqliteCommand
+        Dim cmd = Conn(db).CreateCommand()
+        cmd.CommandText = c.Sql
+        For Each v In c.Vars
+            cmd.Parameters.AddWithValue(Translator.ParamName(v), If(vars(v), DBNull.Value))
+        Next
+        Return cmd
+    End Function
+
     ''' <summary>Runs translated SQL; a SELECT gives a result set typed from the translation.</summary>
     Public Function RunCompiled(db As String, c As Compiled, vars As Func(Of String, Object)) As Output
-        Using cmd = Conn(db).CreateCommand()
-            cmd.CommandText = c.Sql
-            For Each v In c.Vars
-                cmd.Parameters.AddWithValue(Translator.ParamName(v), If(vars(v), DBNull.Value))
-            Next
+        Using cmd = Comando(db, c, vars)
             Try
                 If c.Cols Is Nothing Then Return New RowCount With {.Count = cmd.ExecuteNonQuery(), .Cmd = c.Cmd}
                 Dim rs As New ResultSet With {.Cols = c.Cols.Select(Function(x) New OutCol(x.Name, x.T.Copy())).ToList()}
@@ -339,11 +345,7 @@ Public Class Engine
 
     ''' <summary>Single value of "SELECT expr".</summary>
     Public Function RunScalar(db As String, c As Compiled, vars As Func(Of String, Object)) As Object
-        Using cmd = Conn(db).CreateCommand()
-            cmd.CommandText = c.Sql
-            For Each v In c.Vars
-                cmd.Parameters.AddWithValue(Translator.ParamName(v), If(vars(v), DBNull.Value))
-            Next
+        Using cmd = Comando(db, c, vars)
             Try
                 Dim r = cmd.ExecuteScalar()
                 Return If(TypeOf r Is DBNull, Nothing, r)
