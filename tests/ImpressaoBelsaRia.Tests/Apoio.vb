@@ -58,10 +58,6 @@ Module Apoio
         Dim anterior As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = pasta
         If Path.GetFileName(anterior).StartsWith("belsaria-") Then Directory.Delete(anterior, True)
-        For Each fila As String In Filas
-            Rodar("lpadmin", "-x " & fila).WaitForExit()
-        Next
-        Filas.Clear()
         Environment.SetEnvironmentVariable("BELSARIA_SPOOL", Path.Combine(pasta, "spool"))
         For Each propriedade As System.Configuration.SettingsProperty In Configuracao.Properties
             Configuracao(propriedade.Name) = ""
@@ -84,6 +80,14 @@ Module Apoio
     Private ReadOnly PdfsVistos As New HashSet(Of String)
 
     Private ReadOnly Filas As New List(Of String)
+
+    ''' <summary>Removes the CUPS queues that NovaFila made.</summary>
+    Public Sub RemoverFilas()
+        For Each fila As String In Filas
+            Rodar("lpadmin", "-x " & fila).WaitForExit()
+        Next
+        Filas.Clear()
+    End Sub
 
     ''' <summary>A CUPS queue (cups-pdf) named for this test, for a Windows-driver printer.</summary>
     Public Function NovaFila() As String
@@ -179,6 +183,7 @@ Public MustInherit Class TesteDaLoja
 
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
         ImpressaoBelsaRia.My.MyProject.Forms.Form1 = Nothing
+        RemoverFilas()
         banco.Dispose()
     End Sub
 
