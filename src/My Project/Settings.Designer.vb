@@ -14,6 +14,14 @@ Namespace My
             End Get
         End Property
 
+        ' Mono saves a setting that still holds its default as an empty value; setting each to its
+        ' own value before a save writes the default.
+        Private Sub GravarValoresPadrao(sender As Object, e As Global.System.ComponentModel.CancelEventArgs) Handles MyBase.SettingsSaving
+            For Each propriedade As Global.System.Configuration.SettingsProperty In Me.Properties
+                Me(propriedade.Name) = Me(propriedade.Name)
+            Next
+        End Sub
+
         <Global.System.Configuration.UserScopedSettingAttribute(),
          Global.System.Configuration.DefaultSettingValueAttribute("")>
         Public Property AtivarDDDPadrao() As String

@@ -139,6 +139,44 @@ Public Class InicioTestes
         Assert.Equal("007", Configuracao.NumCadCaixa)
     End Sub
 
+    ''' <summary>
+    ''' A start of the program, under its own config file, on a computer where it never saved its
+    ''' settings: a new application domain, whose name names the settings' folder.
+    ''' </summary>
+    Private Shared Function NaPartida(nome As String, acao As CrossAppDomainDelegate) As Object
+        Dim pasta As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim dominio = AppDomain.CreateDomain(nome, Nothing, New AppDomainSetup With {.ApplicationBase = pasta, .ConfigurationFile = Path.Combine(pasta, "ImpressaoBelsaRia.exe.config")})
+        Try
+            dominio.DoCallBack(acao)
+            Return dominio.GetData("lido")
+        Finally
+            AppDomain.Unload(dominio)
+        End Try
+    End Function
+
+    Private Shared Sub LigarReiniciar()
+        ImpressaoBelsaRia.My.Settings.Reiniciar_6_Horas = "s"
+        ImpressaoBelsaRia.My.Settings.Save()
+    End Sub
+
+    Private Shared Sub LerConfiguracao()
+        AppDomain.CurrentDomain.SetData("lido", ImpressaoBelsaRia.My.Settings.Reiniciar_6_Horas & " " & ImpressaoBelsaRia.My.Settings.Local_Servidor)
+    End Sub
+
+    <Fact>
+    Public Sub UmaGravacaoVoltaNaPartidaSeguinteComOsValoresPadrao()
+        Dim nome As String = "belsaria-" & Guid.NewGuid().ToString("N")
+        Try
+            NaPartida(nome, AddressOf LigarReiniciar)
+
+            Assert.Equal("s localhost", NaPartida(nome, AddressOf LerConfiguracao))
+        Finally
+            For Each pasta In Directory.GetDirectories(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), nome & "*", SearchOption.AllDirectories)
+                Directory.Delete(pasta, True)
+            Next
+        End Try
+    End Sub
+
     <Fact>
     Public Sub LimparEsvaziaORegistroDeFalhas()
         FalhasRegistros.RegistrosdeFalhas("Falha de teste")
