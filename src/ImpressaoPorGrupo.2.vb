@@ -6,12 +6,6 @@ Imports System.ServiceProcess
 Imports System.Net.Mail
 Partial Module ImpressaoPorGrupo
 
-    ''' <summary>
-    ''' Prints the kitchen tickets for one sale's unprinted items, with one pass per product group,
-    ''' printer or sector row returned by the first query. Every failure is swallowed or only
-    ''' logged, and the function always returns True, so the result cannot tell a caller whether
-    ''' anything printed.
-    ''' </summary>
     Private ImpressoraDoProduto As Boolean
 
     ''' <summary>
@@ -40,6 +34,12 @@ Partial Module ImpressaoPorGrupo
         End Try
     End Function
 
+    ''' <summary>
+    ''' Prints the kitchen tickets for one sale's unprinted items, with one pass per product group,
+    ''' printer or sector row returned by the first query. Every failure is swallowed or only
+    ''' logged, and the function always returns True, so the result cannot tell a caller whether
+    ''' anything printed.
+    ''' </summary>
     Private Function ImpressaoGrupo(codigo, NumeroAberturaCaixa_, NomeUsuario_, NomeVendedor_, ValorTotalProduto_, TipoVenda_, CodCliente_, Entregador_, SituacaoDelivery_, AtendDelivery_, EnderecoEntreg_, TaxaEntrega_, SetorEntrega_, CodigoEntregador_, ObsVenda_, MesaComanda_, NomeClienteMesa_, Data_Pedido_, Horas_, HoraImpressao)
 
         Try

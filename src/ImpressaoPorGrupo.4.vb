@@ -266,6 +266,8 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                                     Impresso1.WriteLine("")
                                 Next
                                 Impresso1.Close()
+                                ' The cashier copy (ImpressaoPedidoNoCaixa) prints the group's file under C:\Hermes_.
+                                File.Copy("C:\Taltedex_\Impressoes_\ImpressaoGrupo" & GrupoPrduto & ".txt", "C:\Hermes_\Impressoes_\ImpressaoGrupo" & GrupoPrduto & ".txt", True)
 
                                 ' In unit mode the full ticket is still written to the file, but
                                 ' it is not sent to the group printers.

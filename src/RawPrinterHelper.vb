@@ -106,12 +106,10 @@ Public Class RawPrinterHelper
             Dim dwCount As Int32
             Dim dwWritten As Int32 = 0
 
-            ' Your printer is open.  Assume the text to be printed is in szString.
-            dwCount = szString.Length()
-
             ' Assume that the printer is expecting ANSI text, and then convert
             ' the string to ANSI text.
             pBytes = Marshal.StringToCoTaskMemAnsi(szString)
+            dwCount = BytesAnsi(pBytes, szString)
 
             ' Send the converted ANSI string to the printer.
             SendStringToPrinterGrupo = CBool(WritePrinter(hPrinter, pBytes, dwCount, dwWritten))
@@ -132,12 +130,10 @@ Public Class RawPrinterHelper
             Dim dwCount As Int32
             Dim dwWritten As Int32 = 0
 
-            ' Your printer is open.  Assume the text to be printed is in szString.
-            dwCount = szString.Length()
-
             ' Assume that the printer is expecting ANSI text, and then convert
             ' the string to ANSI text.
             pBytes = Marshal.StringToCoTaskMemAnsi(szString)
+            dwCount = BytesAnsi(pBytes, szString)
 
             ' Send the converted ANSI string to the printer.
             SendStringToPrinter = CBool(WritePrinter(hPrinter, pBytes, dwCount, dwWritten))
@@ -145,6 +141,19 @@ Public Class RawPrinterHelper
         Else
             SendStringToPrinter = False
         End If
+    End Function
+
+    ' The number of bytes that StringToCoTaskMemAnsi gave for szString: one per character on
+    ' Windows, UTF-8 under Mono. They end at the NUL that follows the string's own NULs.
+    Private Shared Function BytesAnsi(ByVal pBytes As IntPtr, ByVal szString As String) As Int32
+        Dim dwCount As Int32 = 0
+        For Each trecho As String In szString.Split(ChrW(0))
+            Do Until Marshal.ReadByte(pBytes, dwCount) = 0
+                dwCount += 1
+            Loop
+            dwCount += 1
+        Next
+        Return dwCount - 1
     End Function
 
     ' Versão alternativa para multibyte 08/03/2016

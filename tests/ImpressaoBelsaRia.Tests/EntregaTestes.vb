@@ -198,6 +198,37 @@ Public Class EntregaTestes
     End Sub
 
     <Fact>
+    Public Sub NaResumidaACopiaDoCaixaECadaTicketDestaVenda()
+        banco.Executar("update tblConfiguracaoTerminal set tipoImpressaoGrupo = 'Resumida', ModeloImpressoraSat = 'Epson T20'")
+        Configurar("Impressao_Pedido_no_Caixa", "SIM")
+        banco.Vender("7001", "Mesa 5", (1, 1), (2, 1))
+        Iniciar()
+
+        Buscar()
+
+        Dim caixa = Impresso("caixa")
+        Assert.Equal(2, Vezes(caixa, "Numero Venda:   7001"))
+        Assert.Equal(1, Vezes(caixa, "Produto: X-Burguer"))
+        Assert.Equal(1, Vezes(caixa, "Produto: Batata frita"))
+    End Sub
+
+    <Fact>
+    Public Sub NumaImpressoraCruaACopiaDoCaixaComAcentosChegaInteira()
+        banco.Executar("update tblConfiguracaoTerminal set ModeloImpressoraSat = 'Epson T20', CaminhoImprCaixa = 'caixaraw'")
+        Configurar("Impressao_Pedido_no_Caixa", "SIM")
+        banco.Vender("1001", "Mesa 5", (1, 1))
+        banco.Executar("update tblCupomVenda set NomeClienteMesa = 'João'
+                        update tblProdVendido set Obs = 'pouco sal, não apimentar, pão à parte'")
+        Iniciar()
+
+        Buscar()
+
+        Dim ticket = File.ReadAllText("C:\Hermes_\Impressoes_\ImpressaoGrupoCozinha.txt")
+        Assert.Contains("obs: pouco sal, não apimentar, pão à parte", ticket)
+        Assert.Contains(ticket & ChrW(27) & "@", Impresso("caixaraw"))
+    End Sub
+
+    <Fact>
     Public Sub MesaDeliveryBalcaoMandaAsVendasSemMesaSoParaOCaixa()
         Configurar("Impressao_Pedido_no_Caixa", "MESA/DELIVERY/BALCAO")
         banco.Vender("1001", "Mesa 5", (1, 1))
