@@ -565,7 +565,8 @@ Partial Public Class Form1
 
     Private Sub ImprimirDadosClienteDelivery(ByVal e As PrintPageEventArgs, ByVal Linha_texto As String)
         Try
-
+            ' Each client line is drawn as a header line: at PrimeiraColuna_, "---" as a rule.
+            ImprimirCabecalhoLinhaDelivery(e, Linha_texto)
         Catch ex As Exception
             Erro = "Erro ao imprimir os dados da entrega"
             Throw

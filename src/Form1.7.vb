@@ -136,6 +136,8 @@ Partial Public Class Form1
 
 
                         ElseIf TipoImpressao = "valorestotais:" Then
+                            ' The totals lines, not their marker, are drawn as the header lines are.
+                            If linha_aux <> "valorestotais:" Then Call ImprimirCabecalhoLinhaDelivery(e, linha_sem_per_excl)
                         ElseIf TipoImpressao = "pagamentos:" Then
                         ElseIf TipoImpressao = "tributos:" Then
                         ElseIf TipoImpressao = "chaveacesso:" Then
@@ -196,6 +198,65 @@ Partial Public Class Form1
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Prints a delivery slip, text in the markers that PrintDelivery_PrintPage reads, on the
+    ''' Windows printer named, with the layout of the Delivery tab's fields. Errors are left to
+    ''' the caller.
+    ''' </summary>
+    Public Sub ImpressaoDeliveryWindows(ByVal impressora As String, ByVal texto As String)
+        ' Non-numeric text throws here, and nothing is printed. Fractional values are rounded
+        ' down. These are the layout fields that the slip's drawing (PrintDelivery_PrintPage and
+        ' its helpers) reads.
+        PrimeiraColuna_ = Int(txtPrimeiraColDelivery.Text)
+        TamanhoCabecalho_ = Int(txtTamanhFonteDelivery.Text)
+        LarguraImpressao_ = Int(txtLarguraDelivery.Text)
+        QuantidadeColuna_ = Int(txtQtdColunaDelivery.Text)
+
+        ' Product fields are two points smaller than the header size read above.
+        TamCodProduto_ = TamanhoCabecalho_ - 2
+        TamDescProduto_ = TamanhoCabecalho_ - 2
+        TamObsProduto_ = TamanhoCabecalho_ - 2
+        TamVlrProduto_ = TamanhoCabecalho_ - 2
+
+        NegCabecalho_ = "s"
+        NegCodProduto_ = ""
+        NegDescProduto_ = "s"
+        NegObsProduto_ = ""
+        NegVlrProduto_ = "s"
+        PrintDialog1.Document = PrintDocument1
+        TamanhoFonte = TamanhoCabecalho_
+        FonteImpressaoDelivery = New Font("Arial", TamanhoFonte, FontStyle.Bold)
+        FonteImpressaoLinhaDelivery = New Font("Arial", TamanhoFonte)
+
+        ' Text before the first marker line is printed as header.
+        TipoImpressao = "cabecalho:"
+
+        ' PrintPage reads _texto, so it must be set before Print is called.
+        _texto = texto
+
+        Dim pDoc As New System.Drawing.Printing.PrintDocument
+        Dim pControll As New System.Drawing.Printing.StandardPrintController
+        CanetaDaImpressora = New Pen(Color.Black, 1)
+
+        ' Example: width 80 gives 70, Bobina = Round(70 * 3.77) = 264 and
+        ' LarguraPapel_ = 284.
+        LarguraImpressao_ = LarguraImpressao_ - 10
+        ' Math.Round with zero digits sends halves to the nearest even number.
+        Bobina = Math.Round(LarguraImpressao_ * 3.77, 0)
+        LarguraPapel_ = Bobina + 20
+
+        ' PaperSize takes hundredths of an inch, so the height 90000 is 900 inches.
+        Dim customPaperSize As New System.Drawing.Printing.PaperSize("personal", LarguraPapel_, 90000)
+
+        PrintDelivery.DefaultPageSettings.PaperSize = customPaperSize
+
+
+        ' StandardPrintController prints without the page progress dialog.
+        PrintDelivery.PrintController = pControll
+        PrintDelivery.PrinterSettings.PrinterName = impressora
+        PrintDelivery.Print()
+    End Sub
+
     Private Sub btnTexteDelivery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTexteDelivery.Click
         Try
             IniciarFontesDelivery()
@@ -208,60 +269,10 @@ Partial Public Class Form1
                 TesteImpressaoDelivery()
 
 
-                ' Non-numeric text throws here; the outer catch shows the error and nothing is
-                ' printed. Fractional values are rounded down. These are the layout fields that
-                ' the slip's drawing (PrintDelivery_PrintPage and its helpers) reads.
-                PrimeiraColuna_ = Int(txtPrimeiraColDelivery.Text)
-                TamanhoCabecalho_ = Int(txtTamanhFonteDelivery.Text)
-                LarguraImpressao_ = Int(txtLarguraDelivery.Text)
-                QuantidadeColuna_ = Int(txtQtdColunaDelivery.Text)
-
-                ' Product fields are two points smaller than the header size read above.
-                TamCodProduto_ = TamanhoCabecalho_ - 2
-                TamDescProduto_ = TamanhoCabecalho_ - 2
-                TamObsProduto_ = TamanhoCabecalho_ - 2
-                TamVlrProduto_ = TamanhoCabecalho_ - 2
-
-                NegCabecalho_ = "s"
-                NegCodProduto_ = ""
-                NegDescProduto_ = "s"
-                NegObsProduto_ = ""
-                NegVlrProduto_ = "s"
-                PrintDialog1.Document = PrintDocument1
-                TamanhoFonte = TamanhoCabecalho_
-                FonteImpressaoDelivery = New Font("Arial", TamanhoFonte, FontStyle.Bold)
-                FonteImpressaoLinhaDelivery = New Font("Arial", TamanhoFonte)
-
-                ' Text before the first marker line is printed as header.
-                TipoImpressao = "cabecalho:"
-
-                ' PrintPage reads _texto, so it must be set before Print is called.
-                _texto = Texto_ImpressaoDelivery
-
-                Dim pDoc As New System.Drawing.Printing.PrintDocument
-                Dim pControll As New System.Drawing.Printing.StandardPrintController
-                CanetaDaImpressora = New Pen(Color.Black, 1)
-
-                ' Example: width 80 gives 70, Bobina = Round(70 * 3.77) = 264 and
-                ' LarguraPapel_ = 284.
-                LarguraImpressao_ = LarguraImpressao_ - 10
-                ' Math.Round with zero digits sends halves to the nearest even number.
-                Bobina = Math.Round(LarguraImpressao_ * 3.77, 0)
-                LarguraPapel_ = Bobina + 20
-
-                ' PaperSize takes hundredths of an inch, so the height 90000 is 900 inches.
-                Dim customPaperSize As New System.Drawing.Printing.PaperSize("personal", LarguraPapel_, 90000)
-
-                PrintDelivery.DefaultPageSettings.PaperSize = customPaperSize
-
-
-                ' StandardPrintController prints without the page progress dialog.
-                PrintDelivery.PrintController = pControll
                 ' With no printer selected SelectedItem is Nothing, this throws and the outer
-                ' catch reports it before anything prints.
-                PrintDelivery.PrinterSettings.PrinterName = cbxImpressoraDelivery.SelectedItem.ToString
-                ' The cut command below is sent only after Print returns, so it follows the slip.
-                PrintDelivery.Print()
+                ' catch reports it before anything prints. The cut command below is sent only
+                ' after the slip has printed, so it follows the slip.
+                ImpressaoDeliveryWindows(cbxImpressoraDelivery.SelectedItem.ToString, Texto_ImpressaoDelivery)
 
                 If cbxCorteDelivery.Checked = True Then
 

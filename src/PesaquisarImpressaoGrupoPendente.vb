@@ -1016,9 +1016,9 @@ WHERE  a.CodigoVenda = @CodigoVenda
 
     ''' <summary>
     ''' Builds the delivery receipt text for a sale whose MesaComanda starts with "Delivery - " and
-    ''' whose CodCliente matches a client. It marks the sale's items printed and writes the text to
-    ''' a file. The file is written, and True returned, even when no delivery row is found; the text
-    ''' is then empty. False comes back when the reader or product query fails, or when an exception
+    ''' whose CodCliente matches a client. It marks the sale's items printed, writes the text to a
+    ''' file and prints it through Form1's delivery slip. The file is written, and True returned,
+    ''' even when no delivery row is found; the text is then empty and nothing is printed. False comes back when the reader or product query fails, or when an exception
     ''' is thrown.
     ''' </summary>
     Private Function NovaImpressaoDelivery(ByVal codigoVenda)
@@ -1192,6 +1192,8 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
             Dim salvar As New System.IO.StreamWriter("C:\Taltedex_\Impressoes_\ImpressaoDelivery.txt")
             salvar.WriteLine(Impressao_)
             salvar.Close()
+            ' A delivery sale's slip goes to ImpressoraEntregaOpcional, a Windows printer in direct mode.
+            If Impressao_ <> "" Then Form1.ImpressaoDeliveryWindows(My.Settings.ImpressoraEntregaOpcional, Impressao_)
 
             Return True
         Catch ex As Exception

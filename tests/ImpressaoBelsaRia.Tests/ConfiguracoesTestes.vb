@@ -140,7 +140,7 @@ Public Class ConfiguracoesTestes
     End Sub
 
     <Fact>
-    Public Sub OTesteDaEntregaSaiNaImpressoraEscolhidaComOCorte()
+    Public Sub OTesteDaEntregaSaiComClienteETotaisNaImpressoraEscolhidaComOCorte()
         EscolherImpressora(Principal.cbxImpressoraDelivery, fila)
         Principal.txtPrimeiraColDelivery.Text = "5"
         Principal.txtTamanhFonteDelivery.Text = "10"
@@ -153,7 +153,9 @@ Public Class ConfiguracoesTestes
         Assert.Empty(ComJanelas(Sub() Clicar(Principal, "btnTexteDelivery_Click")))
 
         Dim slip = Assert.Single(PdfsNovos())
+        Assert.Matches("Cliente: 5 - CLIENTE TESTE[\s\S]*R: DAS FLORES[\s\S]*Telefone: 1100000000", slip)
         Assert.Contains("PORCAO CALABRESA", slip)
+        Assert.Matches("Total produtos: +R\$39,00[\s\S]*Valor de venda: +R\$43,00[\s\S]*Troco ou Cartao:", slip)
         Assert.EndsWith(ChrW(27) & "i" & vbCrLf, Impresso(fila))
     End Sub
 

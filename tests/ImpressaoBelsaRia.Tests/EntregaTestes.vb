@@ -145,11 +145,12 @@ Public Class EntregaTestes
     End Sub
 
     <Fact>
-    Public Sub NaImpressaoDiretaADeliveryGravaOArquivoEMarcaAVenda()
+    Public Sub NaImpressaoDiretaADeliverySaiNoDriverDaImpressoraDeEntregaEMarcaAVenda()
         Dim fila = NovaFila()
         banco.Executar($"update tblGrupoProduto set Impressora = '{fila}', ModeloImpressora = 'Windows', PrimeiraColuna = '5', LarguraImpressao = '78',
                          QuatidadeColunas = '38', TamanhoCabecalho = '10', TamCodProduto = '8', TamDescProduto = '8', TamObsProduto = '8', TamVlrProduto = '8'")
         Configurar("ImprimirDeliveryNoPedido", "SIM")
+        Configurar("ImpressoraEntregaOpcional", fila)
         VenderEntrega("2001")
         Iniciar()
 
@@ -157,9 +158,12 @@ Public Class EntregaTestes
 
         Dim arquivo = File.ReadAllText("C:\Taltedex_\Impressoes_\ImpressaoDelivery.txt")
         Assert.Contains("Codigo da Venda: 2001", arquivo)
-        Assert.Contains("1 - 1 / X-Burguer", arquivo)
         Assert.Contains("Valor  Entrega:            R$ 5,00", arquivo)
         Assert.Equal({"sim", "sim"}, Impressos("2001"))
+        Dim slip = Assert.Single(PdfsNovos())
+        Assert.Matches("Cliente: 1 - Jo.+o da Silva[\s\S]*Rua das Flores", slip)
+        Assert.Matches("1 - 1 / X-Burguer[\s\S]*2 - 3 / Suco de laranja", slip)
+        Assert.Matches("Valor Entrega: +R\$ 5,00[\s\S]*Troco ou Cartao: Troco para 50", slip)
         Assert.Empty(PdfsNovos())
     End Sub
 
