@@ -1018,8 +1018,8 @@ WHERE  a.CodigoVenda = @CodigoVenda
     ''' Builds the delivery receipt text for a sale whose MesaComanda starts with "Delivery - " and
     ''' whose CodCliente matches a client. It marks the sale's items printed, writes the text to a
     ''' file and prints it through Form1's delivery slip. The file is written, and True returned,
-    ''' even when no delivery row is found; the text is then empty and nothing is printed. False comes back when the reader or product query fails, or when an exception
-    ''' is thrown.
+    ''' even when no delivery row is found; the text is then empty and nothing is printed. False
+    ''' comes back when the reader or product query fails, or when an exception is thrown.
     ''' </summary>
     Private Function NovaImpressaoDelivery(ByVal codigoVenda)
         Dim PrimeiraColuna_ As String = My.Settings.Cabecalho

@@ -106,6 +106,8 @@ Public Class RawPrinterHelper
             Dim dwCount As Int32
             Dim dwWritten As Int32 = 0
 
+            ' Your printer is open.  Assume the text to be printed is in szString.
+
             ' Assume that the printer is expecting ANSI text, and then convert
             ' the string to ANSI text.
             pBytes = Marshal.StringToCoTaskMemAnsi(szString)
@@ -129,6 +131,8 @@ Public Class RawPrinterHelper
             Dim pBytes As IntPtr
             Dim dwCount As Int32
             Dim dwWritten As Int32 = 0
+
+            ' Your printer is open.  Assume the text to be printed is in szString.
 
             ' Assume that the printer is expecting ANSI text, and then convert
             ' the string to ANSI text.
