@@ -335,10 +335,9 @@ Partial Public Class Form1
     Private Sub ImprimirRodapeLinha(ByVal e As PrintPageEventArgs, ByVal LinhaTexto As String)
         Try
             Try
-                ' In VB, And evaluates both sides, so a line shorter than three characters makes
-                ' Substring throw; the inner Catch then prints that line plainly in
-                ' FonteImpressaoLinha at PrimeiraColuna_.
-                If LinhaTexto.Length >= 3 And LinhaTexto.Substring(0, 3) = "---" Then
+                ' AndAlso skips Substring for a line shorter than three characters, which then
+                ' prints as text below.
+                If LinhaTexto.Length >= 3 AndAlso LinhaTexto.Substring(0, 3) = "---" Then
                     ' When ComandoCorte_ = "s" the separator is printed as dash text in
                     ' FonteRodape. Otherwise a line is drawn from PrimeiraColuna_ to Bobina and
                     ' the position moves down 5.
@@ -395,7 +394,7 @@ Partial Public Class Form1
     Private Sub ImprimirRodapeLinhaDelivery(ByVal e As PrintPageEventArgs, ByVal LinhaTexto As String)
         Try
             Try
-                If LinhaTexto.Length >= 3 And LinhaTexto.Substring(0, 3) = "---" Then
+                If LinhaTexto.Length >= 3 AndAlso LinhaTexto.Substring(0, 3) = "---" Then
                     If ComandoCorte_ = "s" Then
                         Dim LinhaEstrela As String
                         LinhaEstrela = "-----------------------------------------"
@@ -443,7 +442,7 @@ Partial Public Class Form1
         Try
             Try
                 'posicao do cabecalho.
-                If LinhaTexto.Length >= 3 And LinhaTexto.Substring(0, 3) = "---" Then
+                If LinhaTexto.Length >= 3 AndAlso LinhaTexto.Substring(0, 3) = "---" Then
 
                     If ComandoCorte_ = "s" Then
                         Dim LinhaEstrela As String
@@ -455,9 +454,9 @@ Partial Public Class Form1
                         Linha_ += 5
                     End If
 
-                ElseIf LinhaTexto.Length >= 3 And LinhaTexto.Substring(0, 3) = "TL-" Then
+                ElseIf LinhaTexto.Length >= 3 AndAlso LinhaTexto.Substring(0, 3) = "TL-" Then
                     LinhaTexto = LinhaTexto.Remove(0, 3)
-                    Using Fonte As Font = FonteImpressao
+                    Using Fonte As New Font(FonteImpressao, FonteImpressao.Style)
                         Dim sf As New StringFormat
 
                         sf.Alignment = StringAlignment.Center
@@ -506,7 +505,7 @@ Partial Public Class Form1
         Try
             Try
                 'posicao do cabecalho.
-                If LinhaTexto.Length >= 3 And LinhaTexto.Substring(0, 3) = "---" Then
+                If LinhaTexto.Length >= 3 AndAlso LinhaTexto.Substring(0, 3) = "---" Then
 
                     If ComandoCorte_ = "s" Then
                         Dim LinhaEstrela As String
@@ -518,9 +517,9 @@ Partial Public Class Form1
                         Linha_ += 5
                     End If
 
-                ElseIf LinhaTexto.Length >= 3 And LinhaTexto.Substring(0, 3) = "TL-" Then
+                ElseIf LinhaTexto.Length >= 3 AndAlso LinhaTexto.Substring(0, 3) = "TL-" Then
                     LinhaTexto = LinhaTexto.Remove(0, 3)
-                    Using Fonte As Font = FonteImpressao
+                    Using Fonte As New Font(FonteImpressao, FonteImpressao.Style)
                         Dim sf As New StringFormat
 
                         sf.Alignment = StringAlignment.Center
@@ -556,7 +555,8 @@ Partial Public Class Form1
     End Sub
     Private Sub ImprimirDadosCliente(ByVal e As PrintPageEventArgs, ByVal Linha_texto As String)
         Try
-
+            ' Each client line is drawn as a header line: at PrimeiraColuna_, "---" as a rule.
+            ImprimirCabecalhoLinha(e, Linha_texto)
         Catch ex As Exception
             Erro = "Erro ao imprimir os dados da entrega"
             Throw

@@ -299,17 +299,18 @@ Partial Public Class Form1
             ''''''''VISUALIZADOR DE IMPRESSAO''''''''''''''''''''''''''''''''
 
 
-            Dim pp As New PrintPreviewDialog
-            ' The preview dialog draws through the same print events as PrintDocument1.Print, so
-            ' the fields set above shape the preview too. Zoom 1 shows it at 100%.
-            With pp
-                .Document = PrintDocument1
-                .Text = "ENTREGA"
-                .WindowState = FormWindowState.Maximized
-                .PrintPreviewControl.Zoom = 1
-                .FormBorderStyle = Windows.Forms.FormBorderStyle.Fixed3D
-                .ShowDialog()
-            End With
+            Using pp As New PrintPreviewDialog
+                ' The preview dialog draws through the same print events as PrintDocument1.Print, so
+                ' the fields set above shape the preview too. Zoom 1 shows it at 100%.
+                With pp
+                    .Document = PrintDocument1
+                    .Text = "ENTREGA"
+                    .WindowState = FormWindowState.Maximized
+                    .PrintPreviewControl.Zoom = 1
+                    .FormBorderStyle = Windows.Forms.FormBorderStyle.Fixed3D
+                    .ShowDialog()
+                End With
+            End Using
         Catch ex As Exception
 
         End Try
@@ -362,6 +363,7 @@ Partial Public Class Form1
             LarguraPapel_ = Bobina + 20
 
             Dim customPaper As New PaperSize("personal", LarguraPapel_, 90000)
+            PrintDocument1.DefaultPageSettings.PaperSize = customPaper
             ComandoCorte_ = ComandoCorte
             PrintDocument1.PrintController = pc
             ' An unknown printer name makes Print throw, so the function returns False.
@@ -545,7 +547,7 @@ Partial Public Class Form1
     Private Sub btnPDFTeste_Click(sender As Object, e As EventArgs) Handles btnPDFTeste.Click
         Try
             svfd1.Title = "Salvar Arquivo PDF"
-            svfd1.Filter = "Pdf File|.pdf"
+            svfd1.Filter = "Pdf File|*.pdf"
             svfd1.FilterIndex = 0
             Dim nomearquivo1 = "Teste Impressao Produto " & Now.ToString("yyyy-MM-dd HH:mm:ss")
             ' Colons are not allowed in Windows file names, so HH:mm:ss is written as HHmmss.
@@ -615,7 +617,7 @@ Partial Public Class Form1
                 Dim pc As PrintController = New StandardPrintController()
 
                 ' PrintDocument1 is shared by every handler, so what is assigned to it here stays
-                ' set for the next print.
+                ' set for the next print, but for PrintToFile, which the Finally clears.
                 PrintDocument1.PrintController = pc
                 ' With PrintToFile and PrintFileName set, the PDF printer writes to the chosen
                 ' path instead of asking for one. This needs "Microsoft Print to PDF" installed.
@@ -629,7 +631,9 @@ Partial Public Class Form1
                 Return
             End If
         Catch ex As Exception
-
+            MsgBox("erro; " & ex.ToString)
+        Finally
+            PrintDocument1.PrinterSettings.PrintToFile = False
         End Try
     End Sub
 

@@ -178,10 +178,11 @@ isnull( ComandoCorte, '') as ComandoCorte
                     con.Open()
                     da.SelectCommand = dCmd
                     da.Fill(db, "tblGrupoProduto")
-                    con.Close()
                 Catch ex As Exception
                     ' The failure is appended to txtFalhas instead of shown in a dialog.
                     txtFalhas.Text = txtFalhas.Text & vbCrLf & "Erro ao selecionar impressora do grupo: " & ex.ToString
+                Finally
+                    con.Close()
                 End Try
                 Dim item = 0
                 Dim listView As New ListViewItem
@@ -358,7 +359,7 @@ isnull( ComandoCorte, '') as ComandoCorte
                             FonteImpressaoLinha = New Font("Arial", TamanhoFonte)
                         End If
                     ElseIf linhareplace2 = "DadosdoCliente:" Then
-                        TipoImpressao = "DadosdoCliente"
+                        TipoImpressao = "DadosdoCliente:"
                         TamanhoFonte = TamanhoCabecalho_
                         ' Customer data uses the header size but the product description bold
                         ' flag.

@@ -36,9 +36,8 @@ Partial Module ImpressaoPorGrupo
 
     ''' <summary>
     ''' Prints the kitchen tickets for one sale's unprinted items, with one pass per product group,
-    ''' printer or sector row returned by the first query. Every failure is swallowed or only
-    ''' logged, and the function always returns True, so the result cannot tell a caller whether
-    ''' anything printed.
+    ''' printer or sector row returned by the first query. Failures are logged; one that ends the
+    ''' run returns False, and True means no failure ended it.
     ''' </summary>
     Private Function ImpressaoGrupo(codigo, NumeroAberturaCaixa_, NomeUsuario_, NomeVendedor_, ValorTotalProduto_, TipoVenda_, CodCliente_, Entregador_, SituacaoDelivery_, AtendDelivery_, EnderecoEntreg_, TaxaEntrega_, SetorEntrega_, CodigoEntregador_, ObsVenda_, MesaComanda_, NomeClienteMesa_, Data_Pedido_, Horas_, HoraImpressao)
 
@@ -411,17 +410,18 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                     comando_.Parameters.AddWithValue("@ImpressoraProduto", My.Settings.ImpressoraGrupo & "")
                     Dim dataset_ As New DataSet
                     Dim dataAdapt_ As New SqlClient.SqlDataAdapter
-                    ' A failed batch leaves no table, and the loop below then throws into the
-                    ' outer handler, which skips all remaining rows.
+                    ' A failed batch is logged and this row is skipped.
                     Try
 
                         connection3.Open()
                         dataAdapt_.SelectCommand = comando_
                         dataAdapt_.Fill(dataset_, "tblProdVendido")
 
-                        connection3.Close()
                     Catch ex As Exception
-
+                        FalhasRegistros.RegistrosdeFalhas("Erro ao consultar os itens do grupo " & NomeGrupoProduto & ": " & ex.Message)
+                        Continue For
+                    Finally
+                        connection3.Close()
                     End Try
                     ' This counts the items appended to the combined ticket for this row. The
                     ' combined ticket is written and sent only when the count is above 0.
@@ -475,8 +475,6 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                         ' Items marked "SIM" or "S" in any letter case are skipped here, even if
                         ' the query returned them.
                         If ImpressoProduto.ToUpper = "SIM" Or ImpressoProduto.ToUpper = "S" Then
-
-                            ImpressaoCortada = 0
 
                         Else
 
@@ -551,7 +549,6 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
 
                                     Dim ImpMesa As String = ""
                                     Dim ImpPedido As String = ""
-                                    ImpressaoCortada = 0
                                     ' At least one copy is always sent, even if the helper returns
                                     ' 0 or less for the quantity.
                                     Dim qtds As Integer = Retornoarmaiorvalor(QtdProd)
@@ -626,7 +623,6 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                     Next
                                     Dim ImpMesa As String = ""
                                     Dim ImpPedido As String = ""
-                                    ImpressaoCortada = 0
 
                                     ReimpressaoPedido(NomeGrupoProduto, OrdemCupom, codigo, ImpMesa, textoImpressao, ImpPedido)
                                     ' With "SIM", the same single ticket is also sent to the
@@ -844,7 +840,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
 
                                             ' A via count of 0 or less sends no copy, but the
                                             ' cashier ticket still prints when enabled. Each copy
-                                            ' failure is ignored, and the cut is still sent.
+                                            ' failure is logged, and the cut is still sent.
                                             Dim NumeroVias As Integer = My.Settings.Vias_Impressao_Grupo
                                             For y As Integer = 1 To NumeroVias Step +1
                                                 Try
@@ -852,6 +848,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                                     ImpressaoCortada = 0
                                                     IO.File.Copy(localImpressao, ImpressoraGrupo_)
                                                 Catch ex As Exception
+                                                    FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                                                 End Try
                                                 ImpressaoCortada = "0"
 
@@ -890,7 +887,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                                         IO.File.Copy("C:\Hermes_\Impressoes_\ImpressaoGrupo" & NomeGrupoProduto & ".txt", ImpressoraGrupo_)
 
                                                     Catch ex As Exception
-
+                                                        FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                                                     End Try
                                                     CorteDeImpressoes.CorteDeImpressao(ImpressoraGrupo_)
                                                     ImpressaoCortada = "0"
@@ -906,7 +903,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
 
                                                     IO.File.Copy("C:\Hermes_\Impressoes_\ImpressaoGrupo" & NomeGrupoProduto & ".txt", ImpressoraGrupo_)
                                                 Catch ex As Exception
-
+                                                    FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                                                 End Try
 
                                                 CorteDeImpressoes.CorteDeImpressao(ImpressoraGrupo_)
@@ -1130,7 +1127,8 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
 
 
         Catch ex As Exception
-
+            FalhasRegistros.RegistrosdeFalhas("Erro ao imprimir os pedidos da venda " & codigo & ": " & ex.Message)
+            Return False
         Finally
 
             ' The delivery data is cleared on every exit, so the next sale does not show this
@@ -1139,7 +1137,6 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
 
         End Try
 
-        ' This is also reached after any handled failure.
         Return True
     End Function
 

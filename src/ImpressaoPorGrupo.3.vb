@@ -54,7 +54,7 @@ Partial Module ImpressaoPorGrupo
             Dim con As New SqlConnection("server = " & My.Settings.Local_Servidor & ";database = " & My.Settings.Nome_Banco & "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & "")
             Dim str As String = ""
             str = "SELECT a.OrdemCupom
-tblproduto  (NOLOCK) c
+FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOCK) c
                 WHERE  a.CodigoVenda = @codigo and b.Cod = @CodGrupo 
                 and a.CodigoProduto=c.cod and b.Cod=c.GrupoProduto And Impresso <> 'sim'
                 and a.Situacao in ('Gravado','Finalizado') "
@@ -68,8 +68,9 @@ tblproduto  (NOLOCK) c
                 con.Open()
                 dp.SelectCommand = cmd
                 dp.Fill(dt, "tblProdVendido")
-                con.Close()
             Catch ex As Exception
+            Finally
+                con.Close()
             End Try
             For i As Integer = 0 To dt.Tables("tblProdVendido").Rows.Count - 1
                 Dim condicao As String = dt.Tables("tblProdVendido").Rows(i)("OrdemCupom")
@@ -128,8 +129,11 @@ and StatusVenda in ('IncluidoCupom','Gravado', 'Finalizado') "
             conecta.Open()
             AdaptadorDataSet.SelectCommand = comando
             AdaptadorDataSet.Fill(TabelaDataSet, "tblCupomVenda")
-            conecta.Close()
         Catch ex As Exception
+            FalhasRegistros.RegistrosdeFalhas("Erro ao consultar a venda delivery " & codigovenda & ": " & ex.Message)
+            Return False
+        Finally
+            conecta.Close()
         End Try
         Dim contador As String = "0"
         For i As Integer = 0 To TabelaDataSet.Tables("tblCupomVenda").Rows.Count - 1

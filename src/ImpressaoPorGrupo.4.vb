@@ -7,7 +7,7 @@ Partial Module ImpressaoPorGrupo
     ''' Prints the kitchen tickets for sale codigo. Each group with a printer set and pending items
     ''' is read, and each of its pending items becomes its own ticket. Only codigo, MesaComanda_,
     ''' NomeClienteMesa_, NomeVendedor_ and ObsVenda_ are used from the parameters. The function
-    ''' always returns True, whatever was printed.
+    ''' returns False when the groups cannot be read, and True otherwise, whatever was printed.
     ''' </summary>
     Private Function ImpressaoGrupoSeparado(ByVal codigo, ByVal NumeroAberturaCaixa_, ByVal NomeUsuario_, ByVal NomeVendedor_, ByVal ValorTotalProduto_, ByVal TipoVenda_, ByVal CodCliente_,
                                        ByVal Entregador_, ByVal SituacaoDelivery_, ByVal AtendDelivery_, ByVal EnderecoEntreg_, ByVal TaxaEntrega_, ByVal SetorEntrega_,
@@ -45,10 +45,12 @@ and b.codigoproduto <> '0' "
         Try
             conn.Open()
             Da.SelectCommand = cmd
-            ' Any error while querying is swallowed here, with nothing logged.
             Da.Fill(Ds, "tblGrupoProduto")
-            conn.Close()
         Catch ex As Exception
+            FalhasRegistros.RegistrosdeFalhas("Erro ao consultar os grupos da venda " & codigo & ": " & ex.Message)
+            Return False
+        Finally
+            conn.Close()
         End Try
         Dim temp = ""
 
@@ -108,8 +110,11 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                     conn1.Open()
                     Da1.SelectCommand = cmd1
                     Da1.Fill(Ds1, "tblProdVendido")
-                    conn1.Close()
                 Catch ex As Exception
+                    FalhasRegistros.RegistrosdeFalhas("Erro ao consultar os itens do grupo " & GrupoPrduto & ": " & ex.Message)
+                    Continue For
+                Finally
+                    conn1.Close()
                 End Try
 
                 ' Each item has its own Try, so an error in one item skips only that item's
@@ -287,9 +292,7 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                                         ImpressoraGrup = Impresso
                                         Img = My.Settings.ModeloImpressoraGrupo.ToString.Split("|")(Contados1).ToString
                                         Contados1 = Contados1 + 1
-                                        ' This call gets the whole model setting, not the
-                                        ' per-printer Img. layoutPorDll is read right after it.
-                                        SelecionarImpressora(My.Settings.ModeloImpressoraGrupo)
+                                        SelecionarImpressora(Img)
                                         For t = 1 To CInt(My.Settings.TempoEsperaEntreImpressoesPedido)
 
                                         Next
@@ -523,7 +526,7 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                             End If
                         End If
                     Catch ex As Exception
-
+                        FalhasRegistros.RegistrosdeFalhas("Erro ao imprimir o item do grupo " & GrupoPrduto & ": " & ex.Message)
                     End Try
                     ' The header is cleared after every item, so the next item's ticket starts
                     ' from nothing, with no leftover lines.

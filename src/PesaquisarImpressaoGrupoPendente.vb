@@ -616,9 +616,10 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                             con.Open()
                             Adaptersp.SelectCommand = Cmdp
                             Adaptersp.Fill(dtbs, "tblProdVendido")
-                            con.Close()
                         Catch ex As Exception
-
+                            FalhasRegistros.RegistrosdeFalhas("Erro ao consultar os itens do grupo " & GrupoProduto_ & ": " & ex.Message)
+                        Finally
+                            con.Close()
                         End Try
                         contagem = 0
 
@@ -992,9 +993,10 @@ WHERE  a.CodigoVenda = @CodigoVenda
                 con.Open()
                 Adapter.SelectCommand = Cmd
                 Adapter.Fill(dataSet, "tblProdVendido")
-
-                con.Close()
             Catch ex As Exception
+                FalhasRegistros.RegistrosdeFalhas("Erro ao listar os itens do grupo " & NomGrupo & ": " & ex.Message)
+            Finally
+                con.Close()
             End Try
 
             Dim intContador As Integer = 0
@@ -1155,7 +1157,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     Dim DescProduto As String = dataSet.Tables("tblProdVendido").Rows(i)("DescProduto")
                     Dim VlorUnit_Produto As String = dataSet.Tables("tblProdVendido").Rows(i)("ValorUnitario")
                     Dim VlorTotal_Produto As String = dataSet.Tables("tblProdVendido").Rows(i)("Valortotal")
-                    Dim Ident_Pedido As String = dataSet.Tables("tblProdVendido").Rows(i)("Obs")
+                    Dim Ident_Pedido As String = dataSet.Tables("tblProdVendido").Rows(i)("Obs").ToString
                     Dim QuantidadeVenda_ As Double = QTD_Produto
 
                     Dim ProdValor As String = QuantidadeVenda_ & " / " & VlorUnit_Produto & " / " & VlorTotal_Produto
@@ -1174,11 +1176,13 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     Else
                         Separar_Delivery = ""
                     End If
+                    Impressao_ &= Separar_Delivery
 
                     If My.Settings.Imprimir_Valor_Unit_Entrega = "Sim" Then
                         Impressao_ &= vbCrLf & ContagemProdutos & " - " & CodProduto & " / " & DescProduto & vbCrLf & " - " & Ident_Pedido & vbCrLf & obsProdAddpedidoimpresso
                     Else
-                        Impressao_ &= vbCrLf & ContagemProdutos & " - " & CodProduto & " / " & DescProduto & vbCrLf & " - " & Ident_Pedido & vbCrLf & obsProdAddpedidoimpresso
+                        Dim ProdTotal As String = QuantidadeVenda_ & " / " & VlorTotal_Produto
+                        Impressao_ &= vbCrLf & ContagemProdutos & " - " & CodProduto & " / " & DescProduto & vbCrLf & " - " & Ident_Pedido & vbCrLf & EspacoD.Substring(0, ProdTotal.Count) & " " & ProdTotal
                     End If
 
                     Impressao_ &= vbCrLf & "------------------------------------------"
@@ -1199,7 +1203,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
         Catch ex As Exception
 
         Finally
-
+            BuscarConfiguracaoGeral.con?.Close()
         End Try
         NovaImpressaoDelivery = False
     End Function

@@ -133,10 +133,16 @@ Public Class ConfiguracoesTestes
                                                                      End Sub))
                                    End Sub)
 
-        Assert.Empty(mensagens)
+        Assert.StartsWith("erro; ", Assert.Single(mensagens))
         Assert.False(File.Exists(arquivo))
         Assert.Empty(PdfsNovos())
         Assert.Equal("Microsoft Print to PDF", Principal.PrintDocument1.PrinterSettings.PrinterName)
+
+        ' The next test print goes to the printer, not to the PDF's file.
+        EscolherImpressora(Principal.impressoraComboBox, fila)
+        Assert.Empty(ComJanelas(Sub() Clicar(Principal, "btntesteImpressao_Click")))
+        Assert.Single(PdfsNovos())
+        Assert.False(File.Exists(arquivo))
     End Sub
 
     <Fact>

@@ -86,11 +86,28 @@ Public Class CozinhaTestes
         Assert.Contains("Numero Venda: 1001", ticket.Replace("   ", " ").Replace("  ", " "))
         Assert.Matches("X-Burguer[\s\S]*Batata frita", ticket)
         Assert.Equal("     " & vbLf & "     " & vbLf & Corte, Impresso(fila))
+        ' The paper is (78 - 10) * 3.77 rounded, plus 20, hundredths of an inch wide.
+        Assert.Equal(276, Principal.PrintDocument1.DefaultPageSettings.PaperSize.Width)
         AssertTodosImpressos()
 
         Buscar()
 
         Assert.Empty(PdfsNovos())
+    End Sub
+
+    <Fact>
+    Public Sub NaImpressaoDiretaOsDadosDoClienteEOsTitulosSaemNoTicket()
+        Dim fila = NovaFila()
+        Iniciar()
+        Dim texto = "cabecalho:" & vbCrLf & "TL-Mesa 5" & vbCrLf & "TL-Mesa 6" & vbCrLf & "Dados do Cliente:" & vbCrLf & "Cliente: Ana Souza" & vbCrLf & "produtos:" & vbCrLf & "PD-Produto: X-Burguer"
+
+        Assert.True(Principal.ImpressaoNovaWindows(fila, texto, "5", "10", "78", "38", "8", "8", "8", "8", "", "", "", "", "", "", "", ""))
+
+        Dim linhas = Assert.Single(PdfsNovos()).Split(ChrW(10))
+        Assert.Contains(linhas, Function(l) l.Contains("Cliente: Ana Souza"))
+        ' Titles of the same length are centred alike.
+        Dim recuo = Function(t As String) linhas.First(Function(l) l.Contains(t)).IndexOf(t)
+        Assert.Equal(recuo("Mesa 5"), recuo("Mesa 6"))
     End Sub
 
     <Fact>
@@ -150,6 +167,52 @@ Public Class CozinhaTestes
         Next
         Assert.Equal(2, Vezes(Impresso("expedicao"), Corte))
         AssertTodosImpressos()
+    End Sub
+
+    <Fact>
+    Public Sub PorImpressoraOTicketDosItensComunsSaiMesmoSeguidoDeUmItemUnd()
+        banco.Executar("insert into tblConfiguracaoGeral (Descricao, Definicao) values ('Impressao_Por_Grupo_ou_Impressora', 'IMPRESSORA')")
+        banco.Executar("update tblGrupoProduto set Impressora = 'spool/in/cozinha', ModeloImpressora = 'Padrão', ImpressaoUnitaria = case when Cod = 2 then 'UND' else '' end where Cod in (1, 2)")
+        banco.Vender("1001", "Mesa 5", (1, 1), (3, 1))
+        Iniciar()
+
+        Buscar()
+
+        Dim cozinha = Impresso("cozinha")
+        Assert.Contains("Produto: X-Burguer", cozinha)
+        Assert.Contains("Produto: Suco de laranja", cozinha)
+    End Sub
+
+    <Fact>
+    Public Sub ResumidaSaiEmCadaImpressoraDoGrupoComOSeuModelo()
+        banco.Executar("update tblConfiguracaoTerminal set tipoImpressaoGrupo = 'Resumida'")
+        banco.Executar("update tblGrupoProduto set Impressora = 'spool/in/cozinha|pizzaria', ModeloImpressora = 'Padrão|Bematech MP-4200' where Cod = 1")
+        banco.Vender("1001", "Mesa 5", (1, 1))
+        Iniciar()
+
+        Buscar()
+
+        Assert.Contains("Produto: X-Burguer", Impresso("cozinha"))
+        Assert.DoesNotContain(ChrW(27) & "m", Impresso("cozinha"))
+        Assert.Contains("Produto: X-Burguer", Impresso("pizzaria"))
+        Assert.EndsWith(vbCrLf & ChrW(27) & "m", Impresso("pizzaria"))
+    End Sub
+
+    <Fact>
+    Public Sub UmTicketQueNaoSePodeGravarFicaNoRegistroDeFalhas()
+        banco.Executar("update tblGrupoProduto set GrupoPrduto = 'Bar/Copa' where Cod = 2")
+        banco.Vender("1001", "Mesa 5", (3, 1))
+        Iniciar()
+
+        Buscar()
+
+        Assert.Contains("Erro ao imprimir os pedidos da venda 1001:", Principal.txtFalhas.Text)
+
+        Configuracao.tipoImpressaoGrupo = "Resumida"
+        banco.Vender("1002", "Mesa 6", (3, 1))
+        Buscar()
+
+        Assert.Contains("Erro ao imprimir o item do grupo Bar/Copa:", Principal.txtFalhas.Text)
     End Sub
 
     <Fact>
