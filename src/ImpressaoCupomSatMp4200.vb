@@ -143,9 +143,7 @@ Module ImpressaoCupomSatMp4200
                 End If
 
             Else
-                ' iRetorno is the module-level value left by an earlier print call. The result of
-                ' ConfiguraModeloImpressora is held in iRetornoI.
-                Form1.txtFalhas.Text = Form1.txtFalhas.Text & vbCrLf & "Bematech Não foi possivel imprimir, verifique a impressora. Retorno: " & iRetorno & ""
+                Form1.txtFalhas.Text = Form1.txtFalhas.Text & vbCrLf & "Bematech Não foi possivel imprimir, verifique a impressora. Retorno: " & iRetornoI & ""
                 Return False
             End If
         Catch ex As Exception
@@ -214,7 +212,7 @@ Module ImpressaoCupomSatMp4200
                 End If
 
             Else
-                Form1.txtFalhas.Text = Form1.txtFalhas.Text & vbCrLf & "Não foi possivel imprimir, verifique a impressora. Retorno: " & iRetorno & ""
+                Form1.txtFalhas.Text = Form1.txtFalhas.Text & vbCrLf & "Não foi possivel imprimir, verifique a impressora. Retorno: " & iRetornoI & ""
             End If
 
         Catch ex As Exception
@@ -238,9 +236,6 @@ Module ImpressaoCupomSatMp4200
         'comando de abretura da gaveta
         sComando = Chr(27) & "v" & Chr(200)
         ret = ComandoTX(sComando, Len(sComando))
-        'envia o comando
-        Dim str2 As String = "Abrir gaveta"
-        ret = BematechTX(str2)
         Return False
 
     End Function

@@ -216,6 +216,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                 Dim ValorProdutos As Double = ValorTotalCupom - TaxaEntrega
                 Dim ValorVenda As Double = ValorTotalCupom - ValorDesconto
 
+                arquivo.Write(Cabeçalho)
                 arquivo.WriteLine("Codigo da Venda: " + CodigoVendaCupom)
                 ' Example: "Data: " is 6 characters and is right-aligned to 7; strData fills 10 on
                 ' the left; "Hora: " is right-aligned to 10. This gives " Data: 25/12/2023
@@ -278,8 +279,8 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                 arquivo.WriteLine("Cod |Descricao |Quant | VlorUnit| VlorTot")
                 arquivo.WriteLine("------------------------------------------")
                 Dim contaritem As Integer = 0
-                ' A NULL in any of these columns fails the conversion to String or Double. The
-                ' exception ends the whole receipt with False.
+                ' A NULL in any of these columns but Obs fails the conversion to String or Double.
+                ' The exception ends the whole receipt with False.
                 For k = 0 To ds.Tables("tblProdVendido").Rows.Count - 1
                     contaritem = contaritem + 1
                     Dim codigoProduto As String = ds.Tables("tblProdVendido").Rows(k).Item("CodigoProduto")
@@ -287,7 +288,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     Dim descricao As String = ds.Tables("tblProdVendido").Rows(k).Item("DescProduto")
                     Dim vlrUnit As String = ds.Tables("tblProdVendido").Rows(k).Item("ValorUnitario")
                     Dim vlrTotal As String = ds.Tables("tblProdVendido").Rows(k).Item("Valortotal")
-                    Dim obs As String = ds.Tables("tblProdVendido").Rows(k).Item("Obs")
+                    Dim obs As String = ds.Tables("tblProdVendido").Rows(k).Item("Obs").ToString
                     Dim quant_len As Double = quant
                     ' Example: quant 2, vlrUnit "12,50", vlrTotal "25,00" give "2 / 12,50 / 25,00"
                     ' (17 characters). That many spaces plus one are put in front, so the values
@@ -301,6 +302,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     Dim test As Double = Replace(quant, ",", ".")
                     Dim pulo As String = ""
                     If My.Settings.LinhaPontilhadaEntreProdutospedido.ToUpper = "SIM" Then If contaritem > 1 Then pulo = vbCrLf + "------------------------------" + vbCrLf Else pulo = vbCrLf + vbCrLf Else pulo = ""
+                    arquivo.Write(pulo)
 
                     If My.Settings.Imprimir_Valor_Unit_Entrega = "Sim" Then
                         'Imprime Valor Unitario, nome do produto, Quantidade e Total por item.
@@ -308,9 +310,10 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                         arquivo.WriteLine(" - " & obs)
                         arquivo.WriteLine(QuantVlrUnit)
                     Else
+                        Dim quantTotal As String = quant_len & " / " & vlrTotal
                         arquivo.WriteLine(contaritem & " - " & codigoProduto & " / " & Editar_Texto.ObterStringSemAcentosECaracteresEspeciais(descricao))
                         arquivo.WriteLine(" - " & obs)
-                        arquivo.WriteLine(QuantVlrUnit)
+                        arquivo.WriteLine(stc.Substring(0, Linq.Enumerable.Count(quantTotal)) + " " + quantTotal)
                     End If
 
                     arquivo.WriteLine("------------------------------------------")
@@ -468,7 +471,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     Dim descricao As String = ds.Tables("tblProdVendido").Rows(k).Item("DescProduto")
                     Dim vlrUnit As String = ds.Tables("tblProdVendido").Rows(k).Item("ValorUnitario")
                     Dim vlrTotal As String = ds.Tables("tblProdVendido").Rows(k).Item("Valortotal")
-                    Dim obs As String = ds.Tables("tblProdVendido").Rows(k).Item("Obs")
+                    Dim obs As String = ds.Tables("tblProdVendido").Rows(k).Item("Obs").ToString
 
                     Dim quant_len As Double = quant
                     Dim quantValores As String = quant_len & " / " & vlrUnit & " / " & vlrTotal & ""
@@ -478,6 +481,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     Dim test As Double = Replace(quant, ",", ".")
                     Dim pulo As String = ""
                     If My.Settings.LinhaPontilhadaEntreProdutospedido.ToUpper = "SIM" Then If contaritem > 1 Then pulo = vbCrLf + "------------------------------" + vbCrLf Else pulo = vbCrLf + vbCrLf Else pulo = ""
+                    arquivo.Write(pulo)
                     ' Only the Else branch strips accents from obs.
                     If My.Settings.Imprimir_Valor_Unit_Entrega = "Sim" Then
                         'Imprime Valor Unitario, nome do produto, Quantidade e Total por item.
@@ -485,9 +489,10 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                         arquivo.WriteLine(" - " & obs)
                         arquivo.WriteLine(QuantVlrUnit)
                     Else
+                        Dim quantTotal As String = quant_len & " / " & vlrTotal
                         arquivo.WriteLine(contaritem & " - " & codigoProduto & " / " & Editar_Texto.ObterStringSemAcentosECaracteresEspeciais(descricao))
                         arquivo.WriteLine(" - " & Editar_Texto.ObterStringSemAcentosECaracteresEspeciais(obs))
-                        arquivo.WriteLine(QuantVlrUnit)
+                        arquivo.WriteLine(stc.Substring(0, Linq.Enumerable.Count(quantTotal)) + " " + quantTotal)
                     End If
 
                     arquivo.WriteLine("------------------------------------------")
@@ -671,7 +676,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
 
                                 Select Case My.Settings.OrientCaixa
                                     Case "Direita" : strensagem = "<ad>" + filecontent + "</ad>"
-                                    Case "Esquerda" : strensagem = "<ce>" + filecontent + "</ce>"
+                                    Case "Esquerda" : strensagem = "<ae>" + filecontent + "</ae>"
                                     Case "Centro" : strensagem = "<ce>" + filecontent + "</ce>"
                                 End Select
 
@@ -742,8 +747,8 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
             If layoutPorDll = "nao" Then
                 Dim alinhamento As String = "Direita"
                 Dim comandoAlinhamento As String = 0
-                If alinhamento = "Direita" Then comandoAlinhamento = eLeft
-                If alinhamento = "Esquerda" Then comandoAlinhamento = eRight
+                If alinhamento = "Direita" Then comandoAlinhamento = eRight
+                If alinhamento = "Esquerda" Then comandoAlinhamento = eLeft
                 If alinhamento = "Centro" Then comandoAlinhamento = eCentre
                 Dim tamanhoFonte As String = "G"
                 ' Assigning the Integer 0 to a String gives "0". Both If checks above always
@@ -871,7 +876,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     'letra para dividir a mensagem
                     Select Case My.Settings.OrientCaixa
                         Case "Direita" : strensagem = "<ad>" + filecontent + "</ad>"
-                        Case "Esquerda" : strensagem = "<ce>" + filecontent + "</ce>"
+                        Case "Esquerda" : strensagem = "<ae>" + filecontent + "</ae>"
                         Case "Centro" : strensagem = "<ce>" + filecontent + "</ce>"
                     End Select
 

@@ -58,8 +58,8 @@ Partial Module ImpressaoPorGrupo
 
 
         Catch ex As Exception
-
-
+            FalhasRegistros.RegistrosdeFalhas("Erro ao gravar o pedido do grupo " & NomGrupo & ": " & ex.Message)
+            Exit Sub
         End Try
 
 
@@ -282,10 +282,11 @@ Partial Module ImpressaoPorGrupo
             daRecupPedido.SelectCommand = cmdRecupPedido
             daRecupPedido.Fill(DtsRecupPedido, "tblCupomVenda")
 
-            connBanco.Close()
-
         Catch ex As Exception
-
+            FalhasRegistros.RegistrosdeFalhas("Erro ao consultar a impressora do caixa da venda " & codigo & ": " & ex.Message)
+            Exit Sub
+        Finally
+            connBanco.Close()
         End Try
 
         Dim c As Integer
@@ -355,12 +356,12 @@ Partial Module ImpressaoPorGrupo
                 TextoTam = ""
 
                 If My.Settings.Orientacao_Impressao_Pedido = "Direita" Then
-                    eLeft_ = eLeft
+                    eLeft_ = eRight
 
                 End If
 
                 If My.Settings.Orientacao_Impressao_Pedido = "Esquerda" Then
-                    eLeft_ = eRight
+                    eLeft_ = eLeft
 
                 End If
 
@@ -404,7 +405,7 @@ Partial Module ImpressaoPorGrupo
                     prnGrupo.ClosePrint()
 
                     prnGrupo.OpenPrint(caminhoImpressora)
-                    prnGrupo.SendStringToPrinterGrupo(caminhoImpressora, txtPedidos)
+                    If Not prnGrupo.SendStringToPrinterGrupo(caminhoImpressora, txtPedidos) Then FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                     prnGrupo.ClosePrint()
 
                     prnGrupo.OpenPrint(caminhoImpressora)
@@ -413,10 +414,10 @@ Partial Module ImpressaoPorGrupo
 
 
                     ' lista reaches 1 only when all five jobs finish without an exception.
-                    ' Otherwise the cut is skipped and the error is dropped silently.
+                    ' Otherwise the cut is skipped and the error is logged.
                     lista = lista + 1
                 Catch ex As Exception
-
+                    FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                 Finally
 
                 End Try

@@ -23,9 +23,11 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
             ConCaixa.Open()
             SqlDtUnitarioCaixa.SelectCommand = cmdUnitario
             SqlDtUnitarioCaixa.Fill(DatasetUnitarioCaixa, "tblCupomVenda")
-            ConCaixa.Close()
         Catch ex As Exception
-
+            FalhasRegistros.RegistrosdeFalhas("Erro ao consultar a impressora do caixa da venda " & codigo & ": " & ex.Message)
+            Exit Sub
+        Finally
+            ConCaixa.Close()
         End Try
 
         For f As Integer = 0 To DatasetUnitarioCaixa.Tables("tblCupomVenda").Rows.Count - 1
@@ -91,8 +93,8 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                     Dim OrientacaoImpressao As String = eLeft
                     Dim tamGeralImpressao As String = ""
                     Dim FonteNegritoImpressao As String = ""
-                    If My.Settings.Orientacao_Impressao_Pedido = "Direita" Then OrientacaoImpressao = eLeft
-                    If My.Settings.Orientacao_Impressao_Pedido = "Esquerda" Then OrientacaoImpressao = eRight
+                    If My.Settings.Orientacao_Impressao_Pedido = "Direita" Then OrientacaoImpressao = eRight
+                    If My.Settings.Orientacao_Impressao_Pedido = "Esquerda" Then OrientacaoImpressao = eLeft
                     If My.Settings.Orientacao_Impressao_Pedido = "Centro" Then OrientacaoImpressao = eCentre
 
                     If My.Settings.Tamanho_Impressao_Pedido = "G" Then
@@ -120,7 +122,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                         prnGrupo.ClosePrint()
 
                         prnGrupo.OpenPrint(NomeImpressoraCaixa)
-                        prnGrupo.SendStringToPrinterGrupo(NomeImpressoraCaixa, texto)
+                        If Not prnGrupo.SendStringToPrinterGrupo(NomeImpressoraCaixa, texto) Then FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                         prnGrupo.ClosePrint()
 
                         prnGrupo.OpenPrint(NomeImpressoraCaixa)
@@ -130,6 +132,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                         errocontrolImpressaoGrupo = errocontrolImpressaoGrupo + 1
 
                     Catch ex As Exception
+                        FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                     Finally
 
                     End Try

@@ -41,7 +41,7 @@ Public Class EntregaTestes
         Buscar()
 
         Dim entrega = Impresso("entrega")
-        Assert.StartsWith(ChrW(27) & "!" & ChrW(0) & ChrW(27) & "a0" & "             Entrega", entrega)
+        Assert.StartsWith(ChrW(27) & "!" & ChrW(0) & ChrW(27) & "a2" & "             Entrega", entrega)
         Assert.Contains("Codigo da Venda: 2001", entrega)
         Assert.Contains("Cliente: 1  Joao da Silva", entrega)
         Assert.Contains("Endereço:   Rua das Flores", entrega)
@@ -185,6 +185,29 @@ Public Class EntregaTestes
         Assert.Contains("Pedido Grupo Pizzaria", caixa)
         Assert.Equal(2, Vezes(caixa, ChrW(27) & "@" & String.Concat(Enumerable.Repeat("     " & vbLf, 5)) & Corte))
         Assert.Contains("Pedido Grupo Cozinha", Impresso("cozinha"))
+    End Sub
+
+    <Fact>
+    Public Sub ACopiaDoCaixaADireitaSaiAlinhadaADireitaEAFalhaDaImpressoraFicaNoRegistro()
+        banco.Executar("update tblConfiguracaoTerminal set ModeloImpressoraSat = 'Epson T20'")
+        banco.Executar("update tblGrupoProduto set ImpressaoUnitaria = 'SIM' where Cod = 2")
+        Configurar("Impressao_Pedido_no_Caixa", "SIM")
+        Configurar("Orientacao_Impressao_Pedido", "Direita")
+        banco.Vender("1001", "Mesa 5", (1, 1), (3, 1))
+        Iniciar()
+
+        Buscar()
+
+        Dim caixa = Impresso("caixa")
+        Assert.Equal(2, Vezes(caixa, ChrW(27) & "a2"))
+        Assert.DoesNotContain(ChrW(27) & "a0", caixa)
+        Assert.DoesNotContain("Não foi possivel comunicar com a impressora!", Principal.txtFalhas.Text)
+
+        banco.Vender("1002", "Mesa 6", (1, 1))
+        Environment.SetEnvironmentVariable("BELSARIA_SPOOL", "naoexiste")
+        Buscar()
+
+        Assert.Contains("Não foi possivel comunicar com a impressora!", Principal.txtFalhas.Text)
     End Sub
 
     <Fact>
