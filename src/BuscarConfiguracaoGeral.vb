@@ -74,14 +74,14 @@ Module BuscarConfiguracaoGeral
             sda.SelectCommand = cmdConsulta
             sda.Fill(ds, "tblConfiguracaoGeral")
 
-            strCon.Close()
-
         Catch ex As Exception
 
             ' ex.ToString includes the stack trace, so the logged record shows where the failure
             ' happened.
             FalhasRegistros.RegistrosdeFalhas(ex.ToString)
             Return False
+        Finally
+            strCon.Close()
         End Try
 
         Dim Descricao As String = ""
@@ -790,11 +790,11 @@ Module BuscarConfiguracaoGeral
             sda.SelectCommand = cmdConsulta
             sda.Fill(ds, "tblcabecalhorodape")
 
-            strCon.Close()
-
         Catch ex As Exception
             ' A failed query leaves the header and footer settings at their previous values.
             Return False
+        Finally
+            strCon.Close()
         End Try
         Try
             Dim Descricao As String = ""
@@ -854,12 +854,13 @@ Module BuscarConfiguracaoGeral
 
             sda.SelectCommand = cmdConsulta
             sda.Fill(ds, "tblImpressoras")
-            strCon.Close()
         Catch ex As Exception
             ' Unlike the other loaders, this one shows a dialog on failure. It then returns before
             ' any printer setting is changed.
             MessageBox.Show("Erro", "", MessageBoxButtons.OK)
             Return False
+        Finally
+            strCon.Close()
         End Try
 
         Dim Descricao As String = ""

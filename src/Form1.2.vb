@@ -86,6 +86,7 @@ Partial Public Class Form1
             End If
 
         Catch ex As Exception
+            txtFalhas.Text = txtFalhas.Text & vbCrLf & "Erro ao iniciar: " & ex.ToString
         End Try
     End Sub
     Private Sub CarregarListaDeImpressoras()
@@ -135,10 +136,11 @@ isnull( NegVlrProduto, '') as NegVlrProduto
                 myCon.Open()
                 LerTBLTabela.SelectCommand = myCmd
                 LerTBLTabela.Fill(LerTBL, "tblGrupoProduto")
-                myCon.Close()
             Catch ex As Exception
                 ' The full exception text is appended so that earlier failures stay visible.
                 txtFalhas.Text = txtFalhas.Text & vbCrLf & "listar grupo: " & ex.ToString
+            Finally
+                myCon.Close()
             End Try
             '----  mostrando os itens do produto ' da tabela do banco de dados
             QuantImpDireta = 0
@@ -275,7 +277,7 @@ isnull( NegVlrProduto, '') as NegVlrProduto
             item1 = Replace(Item, "" & pasta & "", "")
             ' Replace compares case-sensitively by default, so only a lowercase ".exe" is removed.
             nomeEXE = Replace(item1, ".exe", "")
-            KillExecultavel(Replace(Item, ".exe", ""))
+            KillExecultavel(nomeEXE)
 
         Next
 
@@ -379,20 +381,19 @@ isnull( NegVlrProduto, '') as NegVlrProduto
             myCon.Open()
             LerTBLTabela.SelectCommand = myCmd
             LerTBLTabela.Fill(LerTBL, "tblConfiguracaoApp")
-            myCon.Close()
         Catch ex As Exception
             If checkteste.Checked = True Then MsgBox("erro; " + ex.ToString)
             Return False
+        Finally
+            myCon.Close()
         End Try
 
         Dim DescricaoConfiguracao As String = ""
         Dim item As New ListViewItem
         For i = 0 To LerTBL.Tables("tblConfiguracaoApp").Rows.Count - 1
 
-            ' Rows with a NULL Descricao are skipped. A NULL Definicao on a matching row throws
-            ' outside any Try here, through iniciarBanco and IniciarAplicativo, up to the empty
-            ' Catch in Form1_Load, and the rest of Load is skipped.
-            If LerTBL.Tables("tblConfiguracaoApp").Rows(i).Item("Descricao") Is DBNull.Value Then
+            ' Rows with a NULL Descricao or Definicao are skipped.
+            If LerTBL.Tables("tblConfiguracaoApp").Rows(i).Item("Descricao") Is DBNull.Value OrElse LerTBL.Tables("tblConfiguracaoApp").Rows(i).Item("Definicao") Is DBNull.Value Then
             Else
 
                 ' Names are matched case-sensitively. If a name appears more than once, the last
@@ -446,9 +447,10 @@ isnull( NegVlrProduto, '') as NegVlrProduto
             myCon.Open()
             LerTBLTabela.SelectCommand = myCmd
             LerTBLTabela.Fill(LerTBL, "tblCadastroCaixa")
-            myCon.Close()
         Catch ex As Exception
             If checkteste.Checked = True Then MsgBox("erro; " + ex.ToString)
+        Finally
+            myCon.Close()
         End Try
         Dim conta As Integer
         conta = 0

@@ -116,6 +116,7 @@ Partial Class Loguin
         Me.Controls.Add(Me.txtNome)
         Me.Controls.Add(Me.btnEntrar)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
         Me.Name = "Loguin"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Loguin"

@@ -44,6 +44,16 @@ Public Class InicioTestes
     End Sub
 
     <Fact>
+    Public Sub UmaDefinicaoNulaNaConfiguracaoDoAppNaoParaOInicio()
+        banco.Executar("insert into tblConfiguracaoApp (Descricao, Definicao) values ('CodTaxaEntrega', NULL)")
+
+        Principal.Show()
+
+        Assert.Equal("Conectado", Principal.lblConexao.Text)
+        Assert.Equal("Restaurante Belsa Ria Ltda - 12.345.678/0001-90", Principal.lblRasaoEmpresa.Text)
+    End Sub
+
+    <Fact>
     Public Sub SemCaixaCadastradoPedeOCadastro()
         banco.Executar("delete from tblCadastroCaixa")
 
