@@ -190,7 +190,7 @@ Partial Public Class FormConfiguracaoTerminal
     Private Function alterarConfiguracaoTerminal()
         Try
             Dim dataJunta = Now()
-            Dim teste As String = dataJunta.ToString("yyy-MM-dd HH: mm:ss")
+            Dim teste As String = dataJunta.ToString("yyy-MM-dd HH:mm:ss")
             strCmdSalvar = "UPDATE tblConfiguracaoTerminal set DataAlteracao=@DataAlteracao,
     UsarSat=@UsarSat,ModeloEquipamentoSat=@ModeloEquipamentoSat,
     ModeloImpressoraSat=@ModeloImpressoraSat,MensAlerta=@MensAlerta,
@@ -297,18 +297,16 @@ Partial Public Class FormConfiguracaoTerminal
         Return False
     End Function
     ''' <summary>
-    ''' Counts this PC's rows and leaves count + 1 in the shared NumeroCaixa. The result is always
-    ''' False, so callers have to read NumeroCaixa instead. On a connection failure NumeroCaixa
-    ''' keeps its previous value.
+    ''' Counts the terminals' rows and leaves count + 1 in the shared NumeroCaixa. The result is
+    ''' always False, so callers have to read NumeroCaixa instead. On a connection failure
+    ''' NumeroCaixa keeps its previous value.
     ''' </summary>
     Public Function ConsultarNumero() As Boolean
 
 
-        Dim strComando As String = "select COUNT(*) as NumeroCaixa from tblConfiguracaoTerminal  (NOLOCK) 
-        where NomePcTerminal=@NomePcTerminal"
+        Dim strComando As String = "select COUNT(*) as NumeroCaixa from tblConfiguracaoTerminal  (NOLOCK) "
         con = New SqlConnection(strcon)
         cmd = New SqlCommand(strComando, con)
-        cmd.Parameters.AddWithValue("@NomePcTerminal", If(nomePc, ""))
         Try
             con.Open()
             dr = cmd.ExecuteReader()
@@ -376,8 +374,8 @@ Partial Public Class FormConfiguracaoTerminal
 
         con = New SqlConnection(strcon)
         cmd = New SqlCommand(strCmdSalvar, con)
-        ' The code is the number of rows already stored under this PC name plus one. With no row
-        ' yet, COUNT(*) is 0, so the code is "1". With two rows, it is "3".
+        ' The code is the number of terminals already stored plus one. With no row yet, COUNT(*)
+        ' is 0, so the code is "1". With two rows, it is "3".
         cmd.Parameters.AddWithValue("@CodigoTerminal", CStr(NumeroCaixa))
         cmd.Parameters.AddWithValue("@DataVenda", teste)
         cmd.Parameters.AddWithValue("@DataAlteracao", teste)

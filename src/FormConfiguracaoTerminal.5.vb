@@ -165,7 +165,7 @@ Partial Public Class FormConfiguracaoTerminal
         If dr.Read() Then
 
             valconta = dr("Quantidade_Numero_Caixa").ToString
-
+            con.Dispose()
 
             ' COUNT(*) is read as text, so only exactly "0" means the number is free.
             If valconta = "0" Then
@@ -183,8 +183,8 @@ Partial Public Class FormConfiguracaoTerminal
 
     End Function
     ''' <summary>
-    ''' The branch follows the saved setting NumCadCaixa, not the text box. Neither block changes
-    ''' that setting, so exactly one of them runs.
+    ''' The branch follows the saved setting NumCadCaixa, not the text box. Only the insert block,
+    ''' the second, sets it, so exactly one of them runs and the next call updates.
     ''' </summary>
     Public Function GravarAlterarNumCaixa()
 
@@ -250,8 +250,11 @@ Partial Public Class FormConfiguracaoTerminal
 
                 Return False
 
+            Finally
+                con.Dispose()
             End Try
             RegistrosdeFalhas("Caixa Gravado com Sucesso!")
+            My.Settings.NumCadCaixa = txtNumeroCadastroCaixa.Text
             con.Dispose()
             con.Dispose()
         End If

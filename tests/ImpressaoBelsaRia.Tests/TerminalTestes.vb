@@ -101,9 +101,27 @@ Public Class TerminalTestes
         Dim caixa = banco.Consultar("select NumCadCaixa, NumeroPcTerminal, IdUnica, Monitorado from tblCadastroCaixa").Rows.Cast(Of DataRow).Single()
         Assert.Equal({"007", Environment.MachineName, ""}, {caixa(0), caixa(1), caixa(3)})
         Assert.Matches("^5(001)?1$", CStr(caixa("IdUnica")))
+
+        tela.txtNumeroCadastroCaixa.Text = "8"
+        Clicar(tela, "btnCadastrar_Click")
+
+        Assert.Contains("Caixa Alterado com Sucesso!", Principal.txtFalhas.Text)
+        Assert.Equal("008", banco.Consultar("select NumCadCaixa from tblCadastroCaixa").Rows.Cast(Of DataRow).Single()(0))
         ImpressaoBelsaRia.My.MyProject.Forms.Form1 = Nothing
         Assert.Empty(ComJanelas(Sub() Principal.Show()))
-        Assert.Equal("007", Configuracao.NumCadCaixa)
+        Assert.Equal("008", Configuracao.NumCadCaixa)
+    End Sub
+
+    <Fact>
+    Public Sub UmTerminalNovoRecebeOCodigoSeguinteAoDosOutros()
+        banco.Executar("update tblConfiguracaoTerminal set NomePcTerminal = 'OUTROPC'")
+        Dim tela = Abrir()
+        tela.cbxParidade.Text = "None"
+
+        Clicar(tela, "btnGravar_Click")
+
+        Assert.Contains("Gravado com sucesso!", Principal.txtFalhas.Text)
+        Assert.Equal("2", banco.Consultar($"select CodigoTerminal from tblConfiguracaoTerminal where NomePcTerminal = '{Environment.MachineName}'").Rows(0)(0))
     End Sub
 
     <Fact>
