@@ -65,7 +65,7 @@ Partial Module ImpressaoPorGrupo
 
     Public Sub PrintCmdCaixa(Impressora As String, LineGrupo As String)
 
-        ' Unlike PrintCmdGrupo, this writes to the path passed in.
+        ' The bytes go to the printer that StartPrintCaixa opened on prnGrupo.
         prnGrupo.SendStringToPrinterGrupo(Impressora, LineGrupo)
 
 
@@ -79,8 +79,8 @@ Partial Module ImpressaoPorGrupo
 
     Public Sub PrintCmdGrupo(LineGrupo As String)
 
-        ' This always writes to the printer in My.Settings.ImpressoraGrupo, whatever path was
-        ' given to StartPrintGrupo.
+        ' SendStringToPrinterGrupo writes to the printer that StartPrintGrupo opened, whatever
+        ' name it is given.
         prnGrupo.SendStringToPrinterGrupo(My.Settings.ImpressoraGrupo, LineGrupo)
 
     End Sub

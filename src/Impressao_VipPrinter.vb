@@ -60,6 +60,7 @@ Module Impressao_VipPrinter
                         ' Bitmap lets Img be disposed while the logo stays usable.
                         LogoPadraoVipPrinter = New Bitmap(Img)
                         Img.Dispose()
+                        IO.File.Delete(strArquivo)
                     Catch ex As System.Exception
                         CN.Dispose()
                     End Try
@@ -242,7 +243,9 @@ Module Impressao_VipPrinter
                 End If
             End If
             '--------------------------- SALTOS DE LINHA DA IMPRESSORA
-            If intQtdeSaltos > 0 Then Printer.NewLine()
+            For salto As Integer = 1 To intQtdeSaltos
+                Printer.NewLine()
+            Next
             Printer.PartialPaperCut()
             '-----------------------------------------------------------
             '                   FECHO A PORTA DA IMPRESSORA

@@ -14,6 +14,7 @@ Module IniciarSQL
     Dim mySC As ServiceProcess.ServiceController
 
     Function teste()
+        mySC = New ServiceProcess.ServiceController("MSSQLSERVER")
         If mySC.Status.Equals(ServiceProcess.ServiceControllerStatus.Stopped) Or
                      mySC.Status.Equals(ServiceProcess.ServiceControllerStatus.StopPending) Then
             Try

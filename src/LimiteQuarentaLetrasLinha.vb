@@ -71,6 +71,8 @@ Module LimiteQuarentaLetrasLinha
 
         Dim VerificaQtd_Numero As Integer = QuantidadeLimite
         Dim Qtd As Integer = VerificaQtd_Numero
+        ' With no characters per line nothing would be taken from the text on each pass.
+        If Qtd < 1 Then Return Texto_Padrao
 
         Try
 
@@ -137,6 +139,8 @@ Module LimiteQuarentaLetrasLinha
 
         Dim VerificaQtd_Numero As Integer = QuantidadeLimite
         Dim Qtd As Integer = VerificaQtd_Numero
+        ' With no characters per line nothing would be taken from the text on each pass.
+        If Qtd < 1 Then Return Texto_Padrao
 
         Try
 

@@ -73,8 +73,12 @@ Public Class RawPrinterHelper
                                 ' PrinterOpen becomes True only when opening the printer, starting
                                 ' the document and starting the page all succeed.
                                 PrinterOpen = True
+                            Else
+                                EndDocPrinter(hPrinter)
                             End If
                         End If
+                        ' What opened without the page starting is closed again.
+                        If Not PrinterOpen Then ClosePrinter(hPrinter)
                     End If
                 Catch ex As System.Exception
                 End Try
@@ -162,7 +166,6 @@ Public Class RawPrinterHelper
 
     ' Versão alternativa para multibyte 08/03/2016
     Public Function SendStringToPrinter2(ByVal szPrinterName As String, ByVal szString As Byte()) As Boolean
-        PrinterOpen = True
         If PrinterOpen Then
 
             ' Declare variables.
