@@ -269,12 +269,12 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     'Preenche o dataset com o resultado da consulta retornada da tabela de produtos vendidos.
                     da.Fill(ds, "tblProdVendido")
 
-                    'Fecha a Conexão com o banco de dados.
-                    conn.Close()
-
                 Catch ex As Exception
                     'Retorna a mensagem de erro.
                     MessageBox.Show("Erro", "", MessageBoxButtons.OK)
+                Finally
+                    'Fecha a Conexão com o banco de dados.
+                    conn.Close()
                 End Try
                 arquivo.WriteLine("Cod |Descricao |Quant | VlorUnit| VlorTot")
                 arquivo.WriteLine("------------------------------------------")
@@ -453,12 +453,12 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     'Preenche o dataset com o resultado da consulta retornada da tabela de produtos vendidos.
                     da.Fill(ds, "tblProdVendido")
 
-                    'Fecha a Conexão com o banco de dados.
-                    conn.Close()
-
                 Catch ex As Exception
                     'Retorna a mensagem de erro.
                     MessageBox.Show("Erro", "", MessageBoxButtons.OK)
+                Finally
+                    'Fecha a Conexão com o banco de dados.
+                    conn.Close()
                 End Try
 
                 arquivo.WriteLine("Cod |Descricao |Quant | VlorUnit| VlorTot")

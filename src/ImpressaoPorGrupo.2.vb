@@ -433,7 +433,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                         Dim OrdemCupom As String = dataset_.Tables("tblProdVendido").Rows(j).Item("OrdemCupom")
                         Dim Quantidade As Double = dataset_.Tables("tblProdVendido").Rows(j).Item("QuantProduto")
                         Dim DescProduto As String = dataset_.Tables("tblProdVendido").Rows(j).Item("DescProduto")
-                        Dim ObsProduto As String = dataset_.Tables("tblProdVendido").Rows(j).Item("Obs")
+                        Dim ObsProduto As String = dataset_.Tables("tblProdVendido").Rows(j).Item("Obs").ToString
                         Dim ImpressoProduto As String = dataset_.Tables("tblProdVendido").Rows(j).Item("Impresso")
                         Dim ValorUnitario As Double = dataset_.Tables("tblProdVendido").Rows(j).Item("ValorUnitario")
                         Dim ValorTotal As Double = dataset_.Tables("tblProdVendido").Rows(j).Item("ValorTotal")

@@ -126,7 +126,7 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                         Dim OrdemCupom As String = Ds1.Tables("tblProdVendido").Rows(Contador)("OrdemCupom")
                         Dim QuantProduto As Double = Ds1.Tables("tblProdVendido").Rows(Contador)("QuantProduto")
                         Dim DescProduto As String = Ds1.Tables("tblProdVendido").Rows(Contador)("DescProduto")
-                        Dim Obs As String = Ds1.Tables("tblProdVendido").Rows(Contador)("Obs")
+                        Dim Obs As String = Ds1.Tables("tblProdVendido").Rows(Contador)("Obs").ToString
                         Dim Impresso As String = Ds1.Tables("tblProdVendido").Rows(Contador)("Impresso")
                         Dim ValorUnitario As Double = Ds1.Tables("tblProdVendido").Rows(Contador)("ValorUnitario")
                         Dim ValorTotal As Double = Ds1.Tables("tblProdVendido").Rows(Contador)("ValorTotal")
