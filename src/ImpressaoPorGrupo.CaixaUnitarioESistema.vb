@@ -45,8 +45,6 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
         Dim VarVias As Integer
         VarVias = CInt(My.Settings.Vias_Impressao_Grupo)
 
-        VarVias = VarVias
-
         For i As Integer = 1 To VarVias
 
             Dim arquivo As New StreamWriter("C:\Hermes_\Impressoes_\ImpressaoGrupo" & NomGrupo.ToString & ".txt")
@@ -76,7 +74,6 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                 Try
                     Dim errocontrolImpressaoGrupo As Integer = 0
                     Dim texto As String = ""
-                    Dim FileLines As Integer = 0
 
                     Dim CaminhoArquivo As String = "C:\Hermes_\Impressoes_\ImpressaoGrupo" & NomGrupo & ".txt"
                     If File.Exists(CaminhoArquivo) Then
@@ -86,9 +83,6 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                         LeitorTexto.Close()
                     End If
 
-                    Dim FontGeralImpressao As String = ChrW(27) & "0"
-                    Dim spread As Char = ChrW(15)
-                    Dim peuqneo As String = ChrW(27) & "E"
 
                     Dim OrientacaoImpressao As String = eLeft
                     Dim tamGeralImpressao As String = ""
@@ -98,8 +92,8 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                     If My.Settings.Orientacao_Impressao_Pedido = "Centro" Then OrientacaoImpressao = eCentre
 
                     If My.Settings.Tamanho_Impressao_Pedido = "G" Then
-                        tamGeralImpressao = ChrW(27) & "!" & ChrW(0)
-                    Else : tamGeralImpressao = ChrW(27) & "!" & ChrW(1)
+                        tamGeralImpressao = eNmlText
+                    Else : tamGeralImpressao = eSmlText
                     End If
 
                     If My.Settings.Usar_Negrito_Impressao_Pedido = "Sim" Then
@@ -142,7 +136,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                     End If
 
                 Catch ex As Exception
-                    Dim ControleFalhaTxT = FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
+                    FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                 End Try
 
             End If
@@ -152,17 +146,17 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                     System.IO.File.Copy("C:\Hermes_\Impressoes_\ImpressaoGrupo" & NomGrupo & ".txt", NomeImpressoraCaixa)
                     CorteDeImpressoes.CorteDeImpressao(NomeImpressoraCaixa)
                 Catch ex As Exception
-                    Dim ControleFalhaTxT = FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! " & vbNewLine & " Verifique Caminho da Impressora!")
+                    FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! " & vbNewLine & " Verifique Caminho da Impressora!")
                 End Try
             End If
 
-            If layoutPorDll_Caixa = "Bematech MP-4200" Or layoutPorDll_Caixa = "Bematech MP-2500" Or layoutPorDll_Caixa = "MP 20 CI" Or layoutPorDll_Caixa = "MP 20 MI" Or layoutPorDll_Caixa = "MP 2000 CI" Or layoutPorDll_Caixa = "MP 2000 TH" Or layoutPorDll_Caixa = "MP 2100 TH" Or layoutPorDll_Caixa = "MP 2100 TH" Or layoutPorDll_Caixa = "MP 4000 TH" Then
+            If layoutPorDll_Caixa = "Bematech MP-4200" Or layoutPorDll_Caixa = "Bematech MP-2500" Or layoutPorDll_Caixa = "MP 20 CI" Or layoutPorDll_Caixa = "MP 20 MI" Or layoutPorDll_Caixa = "MP 2000 CI" Or layoutPorDll_Caixa = "MP 2000 TH" Or layoutPorDll_Caixa = "MP 2100 TH" Or layoutPorDll_Caixa = "MP 4000 TH" Then
 
-                Dim controlVrPRETO_BRANCO_MP4200 As Boolean
+                Dim impressoOk As Boolean
 
-                controlVrPRETO_BRANCO_MP4200 = ImpressaoCupomSatMp4200.iniciarPedidoUnitario(layoutPorDll_Caixa, NomeImpressoraCaixa, CabecalhoPedidoUnitario, ProdutoUnitario, "Sim", rodapetexto)
+                impressoOk = ImpressaoCupomSatMp4200.iniciarPedidoUnitario(layoutPorDll_Caixa, NomeImpressoraCaixa, CabecalhoPedidoUnitario, ProdutoUnitario, "Sim", rodapetexto)
 
-                If controlVrPRETO_BRANCO_MP4200 = True Then
+                If impressoOk = True Then
                 Else
                 End If
             End If
@@ -202,7 +196,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
 
                     '-Aqui Executa Impressao do Texto com Formatacoes De Cortes
                     ret = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(conteudoArquivoImpressoraCaixaFormatado, "0")
-                    If ret = "1" Then
+                    If ret = 1 Then
                     Else
                         FalhasRegistros.RegistrosdeFalhas("Erro ao imprimir codigo de barras.")
                     End If
@@ -218,7 +212,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                     If caracteresSaltos = "" Then
                     Else
                         ret = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(caracteresSaltos, "0")
-                        If ret = "1" Then
+                        If ret = 1 Then
                             '-Aqui Chama Corte Do Papel de Impressão
                             Call CorteDeImpressaoCaixa(ModeloImpressoraCaixa, NomeImpressoraCaixa)
                         Else
@@ -226,7 +220,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                         End If
                     End If
                 Else
-                    FalhasRegistros.RegistrosdeFalhas("Pasta não existe!" & vbNewLine & Keys.D0)
+                    FalhasRegistros.RegistrosdeFalhas("Pasta não existe!" & vbNewLine & 48)
 
                 End If
             End If
@@ -280,8 +274,6 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
             If layoutPorDll = "nao" Then
                 Try
                     Dim errocontrolImpressaoCONTA As Integer = 0
-                    Dim texto As String = ""
-                    Dim FileLines As Integer = 0
 
                     Dim diretorio As String = "C:\Hermes_\Impressoes_\ImpressaoSistema.txt"
 
@@ -294,7 +286,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                     End If
 
                 Catch ex As Exception
-                    Dim ControleFalhaTxT = FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
+                    FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                 End Try
             ElseIf layoutPorDll = "sem" Then
                 Try
@@ -302,15 +294,15 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                     CorteDeImpressaoSQL(caminhoImpressora, modeloimpressora)
                     AlterarSituacaoImpressaoSistema(Id)
                 Catch ex As Exception
-                    Dim ControleFalhaTxT = FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! " & vbNewLine & " Verifique Caminho da Impressora!")
+                    FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! " & vbNewLine & " Verifique Caminho da Impressora!")
                 End Try
-            ElseIf layoutPorDll = "Bematech MP-4200" Or layoutPorDll = "Bematech MP-2500" Or layoutPorDll = "MP 20 CI" Or layoutPorDll = "MP 20 MI" Or layoutPorDll = "MP 2000 CI" Or layoutPorDll = "MP 2000 TH" Or layoutPorDll = "MP 2100 TH" Or layoutPorDll = "MP 2100 TH" Or layoutPorDll = "MP 4000 TH" Then
+            ElseIf layoutPorDll = "Bematech MP-4200" Or layoutPorDll = "Bematech MP-2500" Or layoutPorDll = "MP 20 CI" Or layoutPorDll = "MP 20 MI" Or layoutPorDll = "MP 2000 CI" Or layoutPorDll = "MP 2000 TH" Or layoutPorDll = "MP 2100 TH" Or layoutPorDll = "MP 4000 TH" Then
 
-                Dim controlVrPRETO_BRANCO_MP4200 As Boolean
+                Dim impressoOk As Boolean
 
-                controlVrPRETO_BRANCO_MP4200 = ImpressaoCupomSatMp4200.iniciarPedidoUnitario(layoutPorDll, caminhoImpressora, CabecalhoImpressao, CorpoImpressao, "Sim", RodapeImpressao)
+                impressoOk = ImpressaoCupomSatMp4200.iniciarPedidoUnitario(layoutPorDll, caminhoImpressora, CabecalhoImpressao, CorpoImpressao, "Sim", RodapeImpressao)
 
-                If controlVrPRETO_BRANCO_MP4200 = True Then
+                If impressoOk = True Then
                     Call AlterarSituacaoImpressaoSistema(Id)
                 Else
                 End If
@@ -348,7 +340,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
 
                     '-Aqui Executa Impressao do Texto com Formatacoes De Cortes
                     ret = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(conteudoArquivoImpressoraCaixaFormatado, "0")
-                    If ret = "1" Then
+                    If ret = 1 Then
                     Else
                     End If
 
@@ -364,7 +356,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                     If caracteresSaltos = "" Then
                     Else
                         ret = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(caracteresSaltos, "0")
-                        If ret = "1" Then
+                        If ret = 1 Then
                             Call CorteDeImpressaoSQL(caminhoImpressora, modeloimpressora)
                             AlterarSituacaoImpressaoSistema(Id)
                         Else
@@ -373,7 +365,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                     End If
 
                 Else
-                    FalhasRegistros.RegistrosdeFalhas("Pasta não existe!" & vbNewLine & Keys.D0)
+                    FalhasRegistros.RegistrosdeFalhas("Pasta não existe!" & vbNewLine & 48)
 
                 End If
             End If
@@ -397,11 +389,10 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
             Cmd.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            Dim ControleFalhaSQL = FalhasRegistros.RegistrosdeFalhas("Falha ao salvar situação impressao item, erro:" & vbNewLine & ex.ToString)
+            FalhasRegistros.RegistrosdeFalhas("Falha ao salvar situação impressao item, erro:" & vbNewLine & ex.ToString)
             Return False
         Finally
 
-            Con.Dispose()
             Con.Dispose()
         End Try
     End Function
@@ -436,7 +427,7 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                 Try
                     EndPrintGrupo()
                 Catch ex As Exception
-                    Dim ControleFalhaTxT = FalhasRegistros.RegistrosdeFalhas("Corte de impressao: Não foi possivel comunicar com a impressora! " & ex.ToString)
+                    FalhasRegistros.RegistrosdeFalhas("Corte de impressao: Não foi possivel comunicar com a impressora! " & ex.ToString)
                 End Try
                 Return True
             ElseIf ModeloImpressora = "Elgin" Then
@@ -447,12 +438,12 @@ where CodigoVenda = @CodigoVenda and PcTerminal = NomePcTerminal")
                 Try
                     EndPrintGrupo()
                 Catch ex As Exception
-                    Dim ControleFalhaTxT = FalhasRegistros.RegistrosdeFalhas("Corte de impressao: Não foi possivel comunicar com a impressora! " & ex.ToString)
+                    FalhasRegistros.RegistrosdeFalhas("Corte de impressao: Não foi possivel comunicar com a impressora! " & ex.ToString)
                 End Try
                 Return True
             End If
         Catch ex As Exception
-            Dim ControleFalhaTxT = FalhasRegistros.RegistrosdeFalhas("Corte de impressao: Não foi possivel comunicar com a impressora! " & ex.ToString)
+            FalhasRegistros.RegistrosdeFalhas("Corte de impressao: Não foi possivel comunicar com a impressora! " & ex.ToString)
         End Try
         Return False
     End Function

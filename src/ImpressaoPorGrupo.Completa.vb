@@ -48,7 +48,7 @@ Partial Module ImpressaoPorGrupo
             ' another "|b" stamp to it.
             ComandoCortar = HoraImpressao & "|i" & Now.ToString("yyMMddHHmmss")
 
-            Dim ImpressaoPorGrupo_ As String = ""
+            Dim ColunasAgrupamento As String = ""
 
             ' The grouping mode decides the SELECT columns. In "IMPRESSORA" and "SETOR" modes,
             ' Cod, GrupoPrduto and Uniao are fixed to '', so DISTINCT merges all groups that share
@@ -56,15 +56,15 @@ Partial Module ImpressaoPorGrupo
             ' one row per product group.
             If My.Settings.Impressao_Por_Grupo_ou_Impressora.ToUpper = "IMPRESSORA" Then
 
-                ImpressaoPorGrupo_ = " '' as Cod, '' as GrupoPrduto,  a.Impressora, a.ModeloImpressora, '' as Uniao , isnull(a.Setor,'') as  Setor "
+                ColunasAgrupamento = " '' as Cod, '' as GrupoPrduto,  a.Impressora, a.ModeloImpressora, '' as Uniao , isnull(a.Setor,'') as  Setor "
 
             ElseIf My.Settings.Impressao_Por_Grupo_ou_Impressora.ToUpper = "SETOR" Then
 
-                ImpressaoPorGrupo_ = " '' as Cod, '' as GrupoPrduto,  a.Impressora, a.ModeloImpressora, '' as Uniao , isnull(a.Setor,'') as  Setor "
+                ColunasAgrupamento = " '' as Cod, '' as GrupoPrduto,  a.Impressora, a.ModeloImpressora, '' as Uniao , isnull(a.Setor,'') as  Setor "
 
             Else
 
-                ImpressaoPorGrupo_ = " a.Uniao, a.Cod, a.GrupoPrduto, a.Impressora, a.ModeloImpressora , isnull(a.Setor,'') as  Setor "
+                ColunasAgrupamento = " a.Uniao, a.Cod, a.GrupoPrduto, a.Impressora, a.ModeloImpressora , isnull(a.Setor,'') as  Setor "
 
             End If
             Dim ImpressaoCortada = 0
@@ -86,7 +86,7 @@ set @QtdCliente = (select COUNT(*) from tblCliente  (NOLOCK)
 where cod = (select top 1 codcliente from tblCupomVenda  (NOLOCK) where CodigoVenda = @CodigoVenda))
 
 if @QtdCliente > 0
-SELECT DISTINCT @QtdCliente as 'QtdCliente', " & ImpressaoPorGrupo_ & ", 
+SELECT DISTINCT @QtdCliente as 'QtdCliente', " & ColunasAgrupamento & ", 
 (isnull(b.Idvendedor,'')) as NomeAtendente,
 (convert(nvarchar,e.cod) + ' - ' + isnull(e.NomeCliente,'')) as NomeClienteMesa, isnull(e.EnderecoCliente,'') as Rua, isnull(e.NumeroCliente,'') as Numero,
   isnull(e.BairroCliente,'') as Bairro, isnull(e.CidadeCliente,'') as Cidade, isnull(e.EstadoCliente,'') as Estado,
@@ -101,7 +101,7 @@ b.Impresso <> 'Sim' and b.Situacao in ('Gravado','Finalizado') and
         
 Else
         
-SELECT DISTINCT @QtdCliente as 'QtdCliente', " & ImpressaoPorGrupo_ & ", 
+SELECT DISTINCT @QtdCliente as 'QtdCliente', " & ColunasAgrupamento & ", 
 (isnull(b.Idvendedor, '')) as NomeAtendente,
 ((select top 1 isnull(e.MesaComanda,'') from tblCupomVenda  (NOLOCK) e where e.CodigoVenda = b.CodigoVenda order by e.CodigoVenda desc) + '  ' + 
 (select top 1 isnull(e.NomeClienteMesa,'') from tblCupomVenda (NOLOCK)  e where e.CodigoVenda = b.CodigoVenda order by e.CodigoVenda desc))
@@ -267,39 +267,39 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                 ' In printer and sector modes Cod is '', so it becomes "1" and passes the numeric
                 ' test below through implicit conversion. A group code of "0" skips the row, and a
                 ' non-numeric one throws and ends the run through the outer handler.
-                If (GrupoProduto.ToString = "") Then
+                If (GrupoProduto = "") Then
                     GrupoProduto = "1"
                 End If
                 If GrupoProduto > 0 Then
 
 
                     Dim OrdensCupom As String = ""
-                    Dim Entrega As String = ""
-                    Dim Cliente As String = ""
+                    Dim CondicaoFiltro As String = ""
+                    Dim ColunaAgrupamento As String = ""
                     Dim FiltroGrupo As String = ""
                     ' The filter column, its parameter value and the extra GROUP BY column follow
                     ' the same mode as the first query. In printer and sector modes
                     ' NomeGrupoProduto becomes a fixed word, so every row of the sale writes to
                     ' the same ticket file.
                     If My.Settings.Impressao_Por_Grupo_ou_Impressora.ToUpper() = "IMPRESSORA" Then
-                        Entrega = "  b.Impressora = @FiltroGrupo "
+                        CondicaoFiltro = "  b.Impressora = @FiltroGrupo "
                         FiltroGrupo = My.Settings.ImpressoraGrupo
-                        Cliente = "b.Impressora, "
+                        ColunaAgrupamento = "b.Impressora, "
                         NomeGrupoProduto = "IMPRESSORA"
                     ElseIf My.Settings.Impressao_Por_Grupo_ou_Impressora.ToUpper() = "SETOR" Then
-                        Entrega = "  b.Setor = @FiltroGrupo "
+                        CondicaoFiltro = "  b.Setor = @FiltroGrupo "
                         FiltroGrupo = My.Settings.SetorImpressao
-                        Cliente = "b.Setor, "
+                        ColunaAgrupamento = "b.Setor, "
                         NomeGrupoProduto = "Setor"
                     Else
-                        Entrega = " b.Cod=@FiltroGrupo "
+                        CondicaoFiltro = " b.Cod=@FiltroGrupo "
                         FiltroGrupo = GrupoProduto
-                        Cliente = "b.Cod, "
+                        ColunaAgrupamento = "b.Cod, "
                     End If
                     ' On the product's own printer, only the items of that printer.
                     If ImpressoraDoProduto Then
-                        Entrega = Entrega.Replace("b.Impressora", "c.ImpressoraProduto") & " and c.ImpressoraProduto = @ImpressoraProduto "
-                        Cliente = Cliente & "c.ImpressoraProduto, "
+                        CondicaoFiltro = CondicaoFiltro.Replace("b.Impressora", "c.ImpressoraProduto") & " and c.ImpressoraProduto = @ImpressoraProduto "
+                        ColunaAgrupamento = ColunaAgrupamento & "c.ImpressoraProduto, "
                     End If
 
                     ' This text is placed inside a quoted SQL literal in the update below, so it
@@ -335,7 +335,7 @@ sum(convert(int,a.OrdemImpressao)) as OrdemImpressao,
  b.GrupoPrduto , (select top 1 d.DataHoraAtualizacao FROM tblProdVendido  (NOLOCK) d, 
 tblGrupoProduto  (NOLOCK) e, tblproduto  (NOLOCK) f 
                 WHERE  d.CodigoVenda = @Codigo  and a.CodigoProduto=d.CodigoProduto 
-                and " & Entrega & " 
+                and " & CondicaoFiltro & " 
                 and d.CodigoProduto=f.cod and e.Cod=f.GrupoProduto And Impresso <> 'sim'
                 and d.Situacao in ('Gravado','Finalizado')
 				order by convert(int, d.cod) desc) as DataHoraAtualizacao, 
@@ -343,13 +343,13 @@ tblGrupoProduto  (NOLOCK) e, tblproduto  (NOLOCK) f
 FROM tblProdVendido AS a
 join tblproduto as c on a.CodigoProduto=c.cod 
 JOIN tblGrupoProduto AS b ON  b.Cod=c.GrupoProduto
-                WHERE  a.CodigoVenda =@Codigo and " & Entrega & "
+                WHERE  a.CodigoVenda =@Codigo and " & CondicaoFiltro & "
                 And Impresso <> 'sim'
                 and a.Situacao in ('Gravado','Finalizado') and (a.Idvendedor = @NomeVendedor 
                 or a.Idvendedor = '') and (ContadorImpressao is null or ContadorImpressao = 0)
                 and a.codigoproduto <> '0' 
 
-				group by " & Cliente & " a.CodigoVenda,a.IdVendedor,a.CodigoProduto,a.DescProduto,a.ValorUnitario,
+				group by " & ColunaAgrupamento & " a.CodigoVenda,a.IdVendedor,a.CodigoProduto,a.DescProduto,a.ValorUnitario,
 a.Situacao,a.DescValor,a.DescPorcentagem,a.IdUsuarioDesc,a.Obs,a.Impresso,a.MotivoCancelamento,a.NomePc,
 a.AcreValor,a.AcrePorcentagem,a.Cortesia,a.IdEntradaEstoque,a.MesaComanda,a.Ambiente, b.GrupoPrduto, b.ImpressaoUnitaria
 
@@ -360,7 +360,7 @@ from tblProdVendido (NOLOCK)
 where cod in (Select  a.cod
 FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b,
 tblproduto  (NOLOCK) c
-                WHERE  a.CodigoVenda =@Codigo and " & Entrega & "
+                WHERE  a.CodigoVenda =@Codigo and " & CondicaoFiltro & "
                 and a.CodigoProduto=c.cod and b.Cod=c.GrupoProduto And Impresso <> 'sim'
                 and a.Situacao in ('Gravado','Finalizado') and (a.Idvendedor = @NomeVendedor 
                 or a.Idvendedor = ''))
@@ -379,7 +379,7 @@ FROM tblProdVendido AS a
 join tblproduto as c on a.CodigoProduto=c.cod 
 JOIN tblGrupoProduto AS b ON  b.Cod=c.GrupoProduto
 WHERE  a.CodigoVenda =@Codigo 
-                and " & Entrega & " 
+                and " & CondicaoFiltro & " 
                 And Impresso <> 'sim'
                 and a.Situacao in ('Gravado','Finalizado')  and (a.Idvendedor = @NomeVendedor 
                 or a.Idvendedor = '') and (ContadorImpressao is null or ContadorImpressao = 0)
@@ -391,7 +391,7 @@ Historico = (isnull(Historico,'') + '' + '" & DataHoraPedidoGrupo & "')
 from tblProdVendido (NOLOCK)  
 where cod in (Select  a.cod
 FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOCK) c
-                WHERE  a.CodigoVenda =@Codigo and " & Entrega & " 
+                WHERE  a.CodigoVenda =@Codigo and " & CondicaoFiltro & " 
                 and a.CodigoProduto=c.cod and b.Cod=c.GrupoProduto And Impresso <> 'sim'
                 and a.Situacao in ('Gravado','Finalizado') and (a.Idvendedor = @NomeVendedor 
                 or a.Idvendedor = '') )
@@ -449,9 +449,9 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                         ' a space and the text, 35 characters in all. A values text longer than 42
                         ' characters makes Substring throw.
                         Dim Espaco As String = "                                          "
-                        Dim Quantidaes As Integer = Valores.Count()
-                        Dim qtd As String = Espaco.Substring(0, Quantidaes)
-                        Dim FormatoValores As String = qtd & " " & Valores
+                        Dim TamanhoValores As Integer = Valores.Count()
+                        Dim Recuo As String = Espaco.Substring(0, TamanhoValores)
+                        Dim FormatoValores As String = Recuo & " " & Valores
                         ' When enabled, the values are added to the item note. This makes an empty
                         ' note non-empty and selects the "obs:" layouts below.
                         If My.Settings.Mostrar_ValorProduto_impressao_pedido.ToUpper() = "SIM" Then
@@ -521,7 +521,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
 
                                     If ObsProduto = "" Then
                                         If My.Settings.Imprimir_Codigo_Produto_Pedido = "Sim" Then
-                                            textoImpressao = textoImpressao & vbCrLf & "Codigo Produto: " & CodigoProduto.ToString & vbCrLf & "Quantidade:   " & QtdPrdo2.ToString & vbCrLf & "Produto: " & DescProduto & vbCrLf & "-----------------------------------------"
+                                            textoImpressao = textoImpressao & vbCrLf & "Codigo Produto: " & CodigoProduto & vbCrLf & "Quantidade:   " & QtdPrdo2.ToString & vbCrLf & "Produto: " & DescProduto & vbCrLf & "-----------------------------------------"
                                         Else
                                             textoImpressao = textoImpressao & vbCrLf & "Produto: " & DescProduto & vbCrLf & "Quantidade:   " & QtdPrdo2 & vbCrLf & "-----------------------------------------"
 
@@ -562,7 +562,6 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                     textoImpressao = ""
 
                                 ElseIf ImpressaoUnitaria.ToUpper = "SIM" Then
-                                    Dim QtdProd As Double = Quantidade
                                     Dim QtdPrdo2 As Double = Quantidade
                                     Dim Mesas As String = ""
                                     Dim textoImpressao As String = ""
@@ -601,7 +600,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
 
                                     If ObsProduto = "" Then
                                         If My.Settings.Imprimir_Codigo_Produto_Pedido = "Sim" Then
-                                            textoImpressao = textoImpressao & vbCrLf & "Codigo Produto: " & CodigoProduto.ToString & vbCrLf & "Quantidade:   " & QtdPrdo2.ToString & vbCrLf & "Produto: " & DescProduto & vbCrLf & "-----------------------------------------"
+                                            textoImpressao = textoImpressao & vbCrLf & "Codigo Produto: " & CodigoProduto & vbCrLf & "Quantidade:   " & QtdPrdo2.ToString & vbCrLf & "Produto: " & DescProduto & vbCrLf & "-----------------------------------------"
                                         Else
                                             textoImpressao = textoImpressao & vbCrLf & "Produto: " & DescProduto & vbCrLf & "Quantidade:   " & QtdPrdo2 & vbCrLf & "-----------------------------------------"
 
@@ -636,7 +635,6 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
 
                                         ImpressaoCortada = ImpressaoCortada + 1
 
-                                        Dim QtdProd As Double = Quantidade
                                         Dim QtdPrdo2 As Double = Quantidade
 
 
@@ -671,7 +669,6 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                                 Dim textoImpressao As String = ""
                                                 textoImpressao = My.Settings.CabecalhoPedidoUnitario & vbCrLf & "    Numero Venda:   " & codigo & " Hora:" & DataHoraAtualizacao_.ToString("HH:mm:ss") & vbCrLf & "Atendente: " & NomeVendedor_ & vbCrLf & "    " & MesaComanda_ & " - " & NomeClienteMesa_
 
-                                                Dim Qtd_ As Double = Quantidade
                                                 Dim ProdutoImprimir As String = " 1 - " & DescProduto
 
                                                 If ObsProduto = "" Then
@@ -749,23 +746,22 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                         Else
 
                         End If
-                        ' The string "0" is converted to the Integer 0.
-                        ImpressaoCortada = "0"
+                        ImpressaoCortada = 0
                         ' The file is recreated for every row, so it holds only the current row's
                         ' ticket. It is written under a fixed folder that must already exist;
                         ' otherwise the constructor throws and the outer handler ends the run.
-                        Dim sw9 = New StreamWriter("C:\Hermes_\Impressoes_\ImpressaoGrupo" & NomeGrupoProduto & ".txt")
-                        sw9.WriteLine(txtImpressao)
+                        Dim arquivoPedido = New StreamWriter("C:\Hermes_\Impressoes_\ImpressaoGrupo" & NomeGrupoProduto & ".txt")
+                        arquivoPedido.WriteLine(txtImpressao)
                         If My.Settings.QtdprodutoVendidoCupom = "Sim" Then
-                            sw9.WriteLine("Qtd de produto: " & ValorTotalGrupoPedido)
+                            arquivoPedido.WriteLine("Qtd de produto: " & ValorTotalGrupoPedido)
                         End If
-                        sw9.WriteLine(ComandoCortar + vbCrLf & "|f" & Now.ToString("yyMMddHHmmss"))
+                        arquivoPedido.WriteLine(ComandoCortar + vbCrLf & "|f" & Now.ToString("yyMMddHHmmss"))
                         Dim SaltoLinha As Integer
                         SaltoLinha = My.Settings.SaltosImpressaoPedidos
                         For s As Integer = 0 To SaltoLinha
-                            sw9.WriteLine("")
+                            arquivoPedido.WriteLine("")
                         Next
-                        sw9.Close()
+                        arquivoPedido.Close()
                         txtImpressao = ""
                         ' Only the exact value "Sim" holds back the combined ticket here, while
                         ' the voucher check above accepts any letter case.
@@ -778,7 +774,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                             ' model setting is split the same way and matched by position, as in
                             ' "P1|P2" with "M1|M2". A model list with fewer entries than printers
                             ' throws.
-                            Dim ArrayImpressoras As String() = Impressora.Split(CChar("|"))
+                            Dim ArrayImpressoras As String() = Impressora.Split("|"c)
                             Dim Modelo As String = My.Settings.ModeloImpressoraGrupo
                             Dim ImpressoraGrupo_ As String = My.Settings.ImpressoraGrupo
 
@@ -787,7 +783,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                             For Each item As String In ArrayImpressoras
 
                                 ImpressoraGrupo_ = item
-                                Modelo = My.Settings.ModeloImpressoraGrupo.ToString.Split(CChar("|"))(index).ToString
+                                Modelo = My.Settings.ModeloImpressoraGrupo.Split("|"c)(index)
                                 index = index + 1
 
                                 SelecionarImpressora(Modelo)
@@ -824,7 +820,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                                 ' File.Copy does not overwrite, and the destination
                                                 ' is the printer name taken from the settings.
                                                 IO.File.Copy(localImpressao, ImpressoraGrupo_)
-                                                ImpressaoCortada = "0"
+                                                ImpressaoCortada = 0
 
                                                 ImpressaoUnica_ = ImpressaoUnica_ + 1
 
@@ -850,7 +846,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                                 Catch ex As Exception
                                                     FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                                                 End Try
-                                                ImpressaoCortada = "0"
+                                                ImpressaoCortada = 0
 
                                                 ImpressaoUnica_ = ImpressaoUnica_ + 1
 
@@ -890,7 +886,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                                         FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                                                     End Try
                                                     CorteDeImpressoes.CorteDeImpressao(ImpressoraGrupo_)
-                                                    ImpressaoCortada = "0"
+                                                    ImpressaoCortada = 0
                                                 Else
                                                     ImpressaoPedidoNoCaixa(NomeGrupoProduto, codigo)
                                                 End If
@@ -907,7 +903,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                                 End Try
 
                                                 CorteDeImpressoes.CorteDeImpressao(ImpressoraGrupo_)
-                                                ImpressaoCortada = "0"
+                                                ImpressaoCortada = 0
                                                 If My.Settings.Impressao_Pedido_no_Caixa.ToUpper = "SIM" Then
                                                     ImpressaoPedidoNoCaixa(NomeGrupoProduto, codigo)
                                                 End If
@@ -919,7 +915,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                     Next
 
                                 ElseIf layoutPorDll = "Bematech MP-4200" Or layoutPorDll = "Bematech MP-2500" Or layoutPorDll = "MP 20 CI" Or layoutPorDll = "MP 20 MI" Or layoutPorDll = "MP 2000 CI" _
-                                                     Or layoutPorDll = "MP 2000 TH" Or layoutPorDll = "MP 2100 TH" Or layoutPorDll = "MP 2100 TH" Or layoutPorDll = "MP 4000 TH" Then
+                                                     Or layoutPorDll = "MP 2000 TH" Or layoutPorDll = "MP 2100 TH" Or layoutPorDll = "MP 4000 TH" Then
 
                                     ' As with "sem", the via loop wraps the "MESA/DELIVERY/BALCAO"
                                     ' branch too.
@@ -932,12 +928,12 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                                 If (MesaComanda_.ToString.TrimStart.Substring(0, 4)).ToUpper = "MESA" Or (MesaComanda_.ToString.TrimStart.Substring(0, 4)).ToUpper = "DELI" Then
                                                     ImpressaoCortada = 0
                                                     If ImpressaoCupomSatMp4200.iniciarPedido(layoutPorDll, ImpressoraGrupo_, "", "C:\Hermes_\Impressoes_\ImpressaoGrupo" & NomeGrupoProduto & ".txt", "", "") Then
-                                                        ImpressaoCortada = "0"
+                                                        ImpressaoCortada = 0
                                                     End If
                                                 Else
                                                     ImpressaoCortada = 0
                                                     If ImpressaoCupomSatMp4200.iniciarPedido(layoutPorDll, ImpressoraGrupo_, "", "C:\Hermes_\Impressoes_\ImpressaoGrupo" & NomeGrupoProduto & ".txt", "", "") Then
-                                                        ImpressaoCortada = "0"
+                                                        ImpressaoCortada = 0
                                                     End If
                                                 End If
 
@@ -966,7 +962,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                         Dim localImpressao As String = "C:\Hermes_\Impressoes_\ImpressaoGrupo" & NomeGrupoProduto & ".txt"
                                         Dim ImpressaoUnica_ As Integer = 0
 
-                                        ImpressaoCortada = "0"
+                                        ImpressaoCortada = 0
                                         If My.Settings.Impressao_Pedido_no_Caixa.ToUpper = "MESA/DELIVERY/BALCAO" Then
 
 
@@ -1005,7 +1001,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                                     ' resp is an Integer and the comparison with "1" is
                                                     ' numeric. Only 1 counts as success and allows the
                                                     ' cut.
-                                                    If resp = "1" Then
+                                                    If resp = 1 Then
                                                         ImpressaoCortada = 0
 
                                                         ImpressaoUnica_ = ImpressaoUnica_ + 1
@@ -1026,7 +1022,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                                     If sld = "" Then
                                                     Else
                                                         resp = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(sld, "0")
-                                                        If resp = "1" Then
+                                                        If resp = 1 Then
 
                                                         Else
                                                             FalhasRegistros.RegistrosdeFalhas("Erro ao saltar impressao.")
@@ -1058,7 +1054,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
 
                                                 FormDarumaDR700.imprimir_Imagem()
                                                 Dim textoFormatado As String = ""
-                                                ImpressaoCortada = "0"
+                                                ImpressaoCortada = 0
                                                 Select Case My.Settings.OrientCaixa
                                                     Case "Direita"
                                                         textoFormatado = "<ad>" & Texto & "</ad>"
@@ -1074,7 +1070,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                                         textoFormatado = "<n>" & textoFormatado & "</n>"
                                                 End Select
                                                 resp = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(textoFormatado, "0")
-                                                If resp = "1" Then
+                                                If resp = 1 Then
                                                     ImpressaoCortada = 0
 
                                                     ImpressaoUnica_ = ImpressaoUnica_ + 1
@@ -1091,7 +1087,7 @@ FROM tblProdVendido  (NOLOCK) a, tblGrupoProduto  (NOLOCK) b, tblproduto  (NOLOC
                                                 If sld = "" Then
                                                 Else
                                                     resp = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(sld, "0")
-                                                    If resp = "1" Then
+                                                    If resp = 1 Then
 
                                                     Else
                                                         FalhasRegistros.RegistrosdeFalhas("Erro ao saltar impressao.")

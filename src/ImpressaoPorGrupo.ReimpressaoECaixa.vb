@@ -13,20 +13,20 @@ Partial Module ImpressaoPorGrupo
     ''' </summary>
     Private Sub ReimpressaoPedido(NomGrupo, item, codigo, CabecalhoPedidoUnitario, ProdutoUnitario, rodapetexto)
 
-        Dim modeloImpressoraSt As String
+        Dim impressorasGrupoSt As String
         Dim caminhoImpressora As String()
         Dim modeloImpressora As String
         Dim i As Integer
         Dim CaminhoImpressora_ As String
-        Dim NumeroGrupo As String
+        Dim NomeGrupo As String
 
         Try
 
 
-            NumeroGrupo = NomGrupo
+            NomeGrupo = NomGrupo
 
             'Grava No arquivo txt apenas um item por vez
-            Dim writerOneByOne As New StreamWriter("C:\Hermes_\Impressoes_\ImpressaoGrupo" & NumeroGrupo + ".txt")
+            Dim writerOneByOne As New StreamWriter("C:\Hermes_\Impressoes_\ImpressaoGrupo" & NomeGrupo + ".txt")
             '-------------GERAR TXT---------------------
             If CabecalhoPedidoUnitario <> "" Then
                 writerOneByOne.WriteLine(CabecalhoPedidoUnitario)
@@ -63,8 +63,8 @@ Partial Module ImpressaoPorGrupo
         End Try
 
 
-        modeloImpressoraSt = My.Settings.ImpressoraGrupo
-        caminhoImpressora = modeloImpressoraSt.Split("|")
+        impressorasGrupoSt = My.Settings.ImpressoraGrupo
+        caminhoImpressora = impressorasGrupoSt.Split("|")
 
 
         modeloImpressora = My.Settings.ModeloImpressoraGrupo
@@ -78,7 +78,7 @@ Partial Module ImpressaoPorGrupo
             ' ModeloImpressoraGrupo is split on "|" and indexed in step with ImpressoraGrupo, so
             ' both settings need the same number of entries. For example, "\\pc\cozinha|COM2"
             ' pairs with "nao|sem". A shorter model list throws here, outside any Try.
-            modeloImpressora = My.Settings.ModeloImpressoraGrupo.ToString.Split("|")(contadorImpressorasGrupo).ToString
+            modeloImpressora = My.Settings.ModeloImpressoraGrupo.Split("|")(contadorImpressorasGrupo)
             contadorImpressorasGrupo = contadorImpressorasGrupo + 1
             SelecionarImpressora(modeloImpressora)
             'quebrar Espaço para não ver duas impressoes uma em cima da outra
@@ -95,8 +95,6 @@ Partial Module ImpressaoPorGrupo
                 Try
 
                     Dim lista As Integer = 0
-                    Dim data As String = ""
-                    Dim existe As Integer = 0
 
                     Dim txtfile As String
                     txtfile = "C:\Hermes_\Impressoes_\ImpressaoGrupo" + NomGrupo + ".txt"
@@ -140,7 +138,7 @@ Partial Module ImpressaoPorGrupo
 
                 End Try
 
-            ElseIf layoutPorDll = "Bematech MP-4200" Or layoutPorDll = "Bematech MP-2500" Or layoutPorDll = "MP 20 CI" Or layoutPorDll = "MP 20 MI" Or layoutPorDll = "MP 2000 CI" Or layoutPorDll = "MP 2000 TH" Or layoutPorDll = "MP 2100 TH" Or layoutPorDll = "MP 2100 TH" Or layoutPorDll = "MP 4000 TH" Then
+            ElseIf layoutPorDll = "Bematech MP-4200" Or layoutPorDll = "Bematech MP-2500" Or layoutPorDll = "MP 20 CI" Or layoutPorDll = "MP 20 MI" Or layoutPorDll = "MP 2000 CI" Or layoutPorDll = "MP 2000 TH" Or layoutPorDll = "MP 2100 TH" Or layoutPorDll = "MP 4000 TH" Then
                 ' This branch prints from the strings passed in, not from the group file, so the
                 ' feed lines written to the file never reach it.
                 If ImpressaoCupomSatMp4200.iniciarPedidoUnitario(layoutPorDll, CaminhoImpressora_, CabecalhoPedidoUnitario, ProdutoUnitario, "Sim", rodapetexto) = True Then
@@ -151,7 +149,6 @@ Partial Module ImpressaoPorGrupo
 
 
                 'Read the contents of the file into a stream
-                Dim i_del As Integer = 0
                 Dim reader_del As System.IO.StreamReader
                 Dim fileContents As String = ""
                 Dim txtfile As String
@@ -314,9 +311,6 @@ Partial Module ImpressaoPorGrupo
         Dim VezesImpressao As Integer
         VezesImpressao = My.Settings.Vias_Impressao_Grupo
 
-        'retirar em caso de problema com impressao
-        VezesImpressao = VezesImpressao
-        '--------------------------------------------------------
 
 
 
@@ -329,7 +323,6 @@ Partial Module ImpressaoPorGrupo
                 Dim leitor As System.IO.StreamReader
                 Dim txtPedidos As String = ""
 
-                Dim existe As Integer = 0
 
                 Dim txtfile As String
                 txtfile = "C:\Hermes_\Impressoes_\ImpressaoGrupo" + NomGrupo + ".txt"
@@ -344,45 +337,41 @@ Partial Module ImpressaoPorGrupo
                 End If
 
                 'Começar da parte inicial para impressao
-                Dim iniciar_ As String = Chr(27) + "0"
-                Dim intercale_ As Char = Chr(15)
 
-                Dim tesao_ As String = ChrW(27) + "E"
+                Dim negrito_ As String = ChrW(27) + "E"
 
-                Dim eLeft_ = eLeft
-                Dim TextoOrient As String
+                Dim alinhamento_ = eLeft
                 Dim TextoTam As String
-                TextoOrient = ""
                 TextoTam = ""
 
                 If My.Settings.Orientacao_Impressao_Pedido = "Direita" Then
-                    eLeft_ = eRight
+                    alinhamento_ = eRight
 
                 End If
 
                 If My.Settings.Orientacao_Impressao_Pedido = "Esquerda" Then
-                    eLeft_ = eLeft
+                    alinhamento_ = eLeft
 
                 End If
 
                 If My.Settings.Orientacao_Impressao_Pedido = "Centro" Then
-                    eLeft_ = eCentre
+                    alinhamento_ = eCentre
 
                 End If
 
                 ' ESC ! 0 clears every print-mode bit. ESC ! 1 sets bit 0, which selects the
                 ' smaller font B.
                 If My.Settings.Tamanho_Impressao_Pedido = "G" Then
-                    TextoTam = ChrW(27) + "!" + ChrW(0)
+                    TextoTam = eNmlText
                 Else
-                    TextoTam = ChrW(27) + "!" + ChrW(1)
+                    TextoTam = eSmlText
 
                 End If
 
                 If My.Settings.Usar_Negrito_Impressao_Pedido = "Sim" Then
-                    tesao_ = ChrW(27) + "E"
+                    negrito_ = ChrW(27) + "E"
                 Else
-                    tesao_ = ChrW(27) + "F"
+                    negrito_ = ChrW(27) + "F"
                 End If
 
                 '----------
@@ -393,11 +382,11 @@ Partial Module ImpressaoPorGrupo
                     ' size must reach the printer before the text. eClear is sent last so that ESC
                     ' @ resets those modes before the next job.
                     prnGrupo.OpenPrint(caminhoImpressora)
-                    prnGrupo.SendStringToPrinterGrupo(caminhoImpressora, tesao_)
+                    prnGrupo.SendStringToPrinterGrupo(caminhoImpressora, negrito_)
                     prnGrupo.ClosePrint()
 
                     prnGrupo.OpenPrint(caminhoImpressora)
-                    prnGrupo.SendStringToPrinterGrupo(caminhoImpressora, eLeft_)
+                    prnGrupo.SendStringToPrinterGrupo(caminhoImpressora, alinhamento_)
                     prnGrupo.ClosePrint()
 
                     prnGrupo.OpenPrint(caminhoImpressora)
@@ -458,7 +447,7 @@ Partial Module ImpressaoPorGrupo
         End If
 
 
-        If layoutPorDll_Caixa = "Bematech MP-4200" Or layoutPorDll_Caixa = "Bematech MP-2500" Or layoutPorDll_Caixa = "MP 20 CI" Or layoutPorDll_Caixa = "MP 20 MI" Or layoutPorDll_Caixa = "MP 2000 CI" Or layoutPorDll_Caixa = "MP 2000 TH" Or layoutPorDll_Caixa = "MP 2100 TH" Or layoutPorDll_Caixa = "MP 2100 TH" Or layoutPorDll_Caixa = "MP 4000 TH" Then
+        If layoutPorDll_Caixa = "Bematech MP-4200" Or layoutPorDll_Caixa = "Bematech MP-2500" Or layoutPorDll_Caixa = "MP 20 CI" Or layoutPorDll_Caixa = "MP 20 MI" Or layoutPorDll_Caixa = "MP 2000 CI" Or layoutPorDll_Caixa = "MP 2000 TH" Or layoutPorDll_Caixa = "MP 2100 TH" Or layoutPorDll_Caixa = "MP 4000 TH" Then
 
             If ImpressaoCupomSatMp4200.iniciarPedido(layoutPorDll_Caixa, caminhoImpressora, "", "C:\Hermes_\Impressoes_\ImpressaoGrupo" + NomGrupo + ".txt", "", "") = True Then
 
@@ -470,7 +459,6 @@ Partial Module ImpressaoPorGrupo
 
 
             'Read the contents of the file into a stream
-            Dim i_del As Integer = 0
             Dim reader_del As System.IO.StreamReader
             Dim fileContents As String = ""
 

@@ -285,7 +285,6 @@ ContadorImpressao = isnull(ContadorImpressao, 0) + 1
             retorno = False
         Finally
             cn.Dispose()
-            cn.Dispose()
         End Try
         Return (retorno)
 

@@ -52,7 +52,7 @@ and b.codigoproduto <> '0' "
         Finally
             conn.Close()
         End Try
-        Dim temp = ""
+        Dim NomeClienteMesaImpresso = ""
 
         Dim dataFixa As Date
         Dim horaFixa As Date
@@ -71,7 +71,7 @@ and b.codigoproduto <> '0' "
             Dim NomeClienteMesa As String = Ds.Tables("tblGrupoProduto").Rows(ContadorProduto)("NomeClienteMesa")
             ' CodItens is a string compared with a number, so a group code of 0 is skipped.
             If CodItens > 0 Then
-                Dim opressagupo As String = "
+                Dim DataHoraPedidoGrupo As String = "
  data e hora consulta e Impressao: " & Now.ToString("dd/MM/yyyy HH:mm:ss")
                 Dim conn1 As New SqlConnection("server = " & My.Settings.Local_Servidor & ";" &
                                    "database = " & My.Settings.Nome_Banco & "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & "")
@@ -102,7 +102,7 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                 cmd1.Parameters.AddWithValue("@ImpressoraProduto", My.Settings.ImpressoraGrupo & "")
                 cmd1.Parameters.AddWithValue("@codigo", Convert.ToString(codigo))
                 cmd1.Parameters.AddWithValue("@CodItens", CodItens)
-                cmd1.Parameters.AddWithValue("@Historico", opressagupo)
+                cmd1.Parameters.AddWithValue("@Historico", DataHoraPedidoGrupo)
                 cmd1.Connection = conn1
                 Dim Ds1 As New DataSet
                 Dim Da1 As New SqlDataAdapter
@@ -135,20 +135,20 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                         ' Value line "quantity / unit / total". It is indented by as many spaces
                         ' as its own length plus one. For example, "2 / 10,00 / 20,00" has 17
                         ' characters and gets 18 spaces before it. The text must be no longer than
-                        ' tam, or Substring throws and the item is skipped.
-                        Dim tamValor = (QuantProduto & " / " & ValorUnitario.ToString("N2") & " / " & ValorTotal.ToString("N2")) & ""
-                        Dim tam = "                                          "
-                        Dim tamValor1 = tamValor.Count
-                        Dim tamValor2 = tam.Substring(0, tamValor1)
-                        Dim tamValor3 = tamValor2 & " " & tamValor
+                        ' Espaco, or Substring throws and the item is skipped.
+                        Dim Valores = (QuantProduto & " / " & ValorUnitario.ToString("N2") & " / " & ValorTotal.ToString("N2")) & ""
+                        Dim Espaco = "                                          "
+                        Dim TamanhoValores = Valores.Count
+                        Dim Recuo = Espaco.Substring(0, TamanhoValores)
+                        Dim FormatoValores = Recuo & " " & Valores
 
                         ' The value line goes into Obs only when the setting is "SIM", in any
                         ' letter case.
                         If My.Settings.Mostrar_ValorProduto_impressao_pedido.ToUpper = "SIM" Then
                             If Obs = "" Then
-                                Obs = tamValor3
+                                Obs = FormatoValores
                             Else
-                                Obs = Obs & vbNewLine & tamValor3
+                                Obs = Obs & vbNewLine & FormatoValores
                             End If
                         End If
                         If VizualizardadosEntraga.DadosLocalEntrega_Venda = "" Then
@@ -170,7 +170,7 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                         ' The header is built per item: date, time, sale number, table/comanda
                         ' with customer, and attendant.
                         Cabecalho = Cabecalho & vbNewLine & vbNewLine & "Data: " & dataFixa & "     Hora: " & horaFixa & vbNewLine & "Numero Venda:   " & codigo & vbNewLine & "" & DadosCliente & vbNewLine & "Atendente: " & NomeVendedor_
-                        If temp = "" Then
+                        If NomeClienteMesaImpresso = "" Then
                             If ObsVenda_ <> "" Then
                                 Cabecalho = Cabecalho & vbNewLine & ObsVenda_ & vbNewLine & "-----------------------------------------"
                             Else
@@ -178,9 +178,9 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                             End If
                         Else
                             If ObsVenda_ <> "" Then
-                                Cabecalho = Cabecalho & vbNewLine & ObsVenda_ & vbNewLine & temp & vbNewLine & "-----------------------------------------"
+                                Cabecalho = Cabecalho & vbNewLine & ObsVenda_ & vbNewLine & NomeClienteMesaImpresso & vbNewLine & "-----------------------------------------"
                             Else
-                                Cabecalho = Cabecalho & vbNewLine & temp & vbNewLine & "-----------------------------------------"
+                                Cabecalho = Cabecalho & vbNewLine & NomeClienteMesaImpresso & vbNewLine & "-----------------------------------------"
                             End If
                         End If
 
@@ -189,19 +189,17 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                             j = 0
                         Else
                             j = j + 1
-                            Dim total = QuantProduto
-                            Dim QuantProduto1 = total
                             If Obs = "" Then
                                 If My.Settings.Imprimir_Codigo_Produto_Pedido = "Sim" Then
-                                    Cabecalho = Cabecalho & vbNewLine & "Codigo Produto: " & CodigoProduto & vbNewLine & "Quantidade:   " & QuantProduto1 & vbNewLine & "Produto: " & DescProduto & vbNewLine & "-----------------------------------------" & vbNewLine & " " & vbNewLine & " " & vbNewLine & " "
+                                    Cabecalho = Cabecalho & vbNewLine & "Codigo Produto: " & CodigoProduto & vbNewLine & "Quantidade:   " & QuantProduto & vbNewLine & "Produto: " & DescProduto & vbNewLine & "-----------------------------------------" & vbNewLine & " " & vbNewLine & " " & vbNewLine & " "
                                 Else
-                                    Cabecalho = Cabecalho & vbNewLine & "Produto: " & DescProduto & vbNewLine & "Quantidade:   " & QuantProduto1 & vbNewLine & "-----------------------------------------" & vbNewLine & " " & vbNewLine & " " & vbNewLine & " "
+                                    Cabecalho = Cabecalho & vbNewLine & "Produto: " & DescProduto & vbNewLine & "Quantidade:   " & QuantProduto & vbNewLine & "-----------------------------------------" & vbNewLine & " " & vbNewLine & " " & vbNewLine & " "
                                 End If
                             Else
                                 If My.Settings.Imprimir_Codigo_Produto_Pedido = "Sim" Then
-                                    Cabecalho = Cabecalho & vbNewLine & "Codigo Produto: " & CodigoProduto & vbNewLine & "Quantidade:   " & QuantProduto1 & vbNewLine & "Produto: " & DescProduto & vbNewLine & "obs: " & Obs & vbNewLine & "-----------------------------------------" & vbNewLine & " " & vbNewLine & " " & vbNewLine & " "
+                                    Cabecalho = Cabecalho & vbNewLine & "Codigo Produto: " & CodigoProduto & vbNewLine & "Quantidade:   " & QuantProduto & vbNewLine & "Produto: " & DescProduto & vbNewLine & "obs: " & Obs & vbNewLine & "-----------------------------------------" & vbNewLine & " " & vbNewLine & " " & vbNewLine & " "
                                 Else
-                                    Cabecalho = Cabecalho & vbNewLine & "Produto: " & DescProduto & vbNewLine & "Quantidade:   " & QuantProduto1 & vbNewLine & "obs: " & Obs & vbNewLine & "-----------------------------------------" & vbNewLine & " " & vbNewLine & " " & vbNewLine & " "
+                                    Cabecalho = Cabecalho & vbNewLine & "Produto: " & DescProduto & vbNewLine & "Quantidade:   " & QuantProduto & vbNewLine & "obs: " & Obs & vbNewLine & "-----------------------------------------" & vbNewLine & " " & vbNewLine & " " & vbNewLine & " "
                                 End If
 
                             End If
@@ -210,14 +208,13 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                             ' under 1 are raised to 1, so at least one coupon is printed. For a
                             ' value of 3 the loop runs 0 to 2, giving 3 coupons.
                             If My.Settings.ImpressaoPedidoUnitario = "Sim" Then
-                                Dim QuantidadeCupons As Double = CDbl(Retornoarmaiorvalor(QuantProduto1))
+                                Dim QuantidadeCupons As Double = CDbl(Retornoarmaiorvalor(QuantProduto))
                                 If QuantidadeCupons < 1 Then QuantidadeCupons = 1
-                                For contumar As Integer = 0 To CInt(QuantidadeCupons - 1)
+                                For indiceCupom As Integer = 0 To CInt(QuantidadeCupons - 1)
                                     ' The coupon time comes from the item's DataHoraAtualizacao,
                                     ' not from the time of printing.
                                     Dim datahistorico As Date = CDate(DataHoraAtualizacao)
                                     Dim CabecalhoUnitario As String = My.Settings.CabecalhoPedidoUnitario & vbNewLine & "    Numero Venda:   " & codigo & " Hora:" & datahistorico.ToString("HH:mm:ss") & vbNewLine & "Atendente: " & NomeVendedor_ & vbNewLine & "    " & MesaComanda_ & " - " & NomeClienteMesa_
-                                    Dim renovar = QuantProduto1
                                     Dim desc = " 1 - " & DescProduto
                                     If Obs = "" Then
                                     Else
@@ -259,7 +256,7 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                                         i = i + 1
                                     End If
                                 End If
-                                j = "0"
+                                j = 0
 
                                 ' The group's ticket file is overwritten for every item, so it
                                 ' always holds only the current item. The folder must already
@@ -283,34 +280,31 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                                     ' separated by "|": the nth model goes with the nth printer.
                                     ' The model list needs at least as many entries as the printer
                                     ' list.
-                                    Dim ImpGrupo1() As String = ImpGrupo.Split("|")
-                                    Dim Img = My.Settings.ModeloImpressoraGrupo
+                                    Dim ArrayImpressoras() As String = ImpGrupo.Split("|")
+                                    Dim Modelo = My.Settings.ModeloImpressoraGrupo
                                     Dim ImpressoraGrup = My.Settings.ImpressoraGrupo
-                                    Dim Contados1 = 0
-                                    For Each c As String In ImpGrupo1
-                                        Impresso = c
-                                        ImpressoraGrup = Impresso
-                                        Img = My.Settings.ModeloImpressoraGrupo.ToString.Split("|")(Contados1).ToString
-                                        Contados1 = Contados1 + 1
-                                        SelecionarImpressora(Img)
+                                    Dim indiceImpressora = 0
+                                    For Each c As String In ArrayImpressoras
+                                        ImpressoraGrup = c
+                                        Modelo = My.Settings.ModeloImpressoraGrupo.Split("|")(indiceImpressora)
+                                        indiceImpressora = indiceImpressora + 1
+                                        SelecionarImpressora(Modelo)
                                         For t = 1 To CInt(My.Settings.TempoEsperaEntreImpressoesPedido)
 
                                         Next
 
                                         'Codigo Abaixo eh para imprmir em impressora windows COMANDA INDIVIDUAL
                                         If layoutPorDll = "nao" Then
-                                            Dim foi = 0
+                                            Dim copias = 0
                                             If My.Settings.Impressao_Pedido_no_Caixa.ToUpper = "MESA/DELIVERY/BALCAO" Then
                                                 If MesaComanda_.ToString.TrimStart.Count >= 2 Then
                                                     Try
-                                                        Dim caminho As String = ""
-                                                        Dim count3 As Integer = 0
                                                         Dim arquivo As String = "C:\Taltedex_\Impressoes_\ImpressaoGrupo" & GrupoPrduto & ".txt"
                                                         ' The ticket text is copied to the printer name,
-                                                        ' which is used as a file path. foi counts whether
+                                                        ' which is used as a file path. copias counts whether
                                                         ' the copy succeeded.
                                                         File.Copy(arquivo, ImpressoraGrup)
-                                                        foi = foi + 1
+                                                        copias = copias + 1
                                                     Catch ex As Exception
                                                         FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                                                     End Try
@@ -319,21 +313,19 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                                                 End If
                                             Else
                                                 Try
-                                                    Dim caminho As String = ""
-                                                    Dim count3 As Integer = 0
                                                     Dim arquivo As String = "C:\Taltedex_\Impressoes_\ImpressaoGrupo" & GrupoPrduto & ".txt"
                                                     File.Copy(arquivo, ImpressoraGrup)
-                                                    foi = foi + 1
+                                                    copias = copias + 1
                                                 Catch ex As Exception
-                                                    ' foi is reset on failure, so no cut is sent after a
+                                                    ' copias is reset on failure, so no cut is sent after a
                                                     ' failed copy.
-                                                    foi = 0
+                                                    copias = 0
                                                     FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                                                 End Try
                                                 ' The paper is cut only when the copy to this
                                                 ' printer succeeded.
-                                                If foi > 0 Then
-                                                    CorteDeImpressaoGrupo(ImpressoraGrup, Img)
+                                                If copias > 0 Then
+                                                    CorteDeImpressaoGrupo(ImpressoraGrup, Modelo)
                                                 End If
                                                 If My.Settings.Impressao_Pedido_no_Caixa.ToUpper = "SIM" Then
                                                     ImpressaoPedidoNoCaixa(GrupoPrduto, codigo)
@@ -367,7 +359,7 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                                                 FalhasRegistros.RegistrosdeFalhas("Não foi possivel comunicar com a impressora! ")
                                             End Try
 
-                                        ElseIf layoutPorDll = "Bematech MP-4200" Or layoutPorDll = "Bematech MP-2500" Or layoutPorDll = "MP 20 CI" Or layoutPorDll = "MP 20 MI" Or layoutPorDll = "MP 2000 CI" Or layoutPorDll = "MP 2000 TH" Or layoutPorDll = "MP 2100 TH" Or layoutPorDll = "MP 2100 TH" Or layoutPorDll = "MP 4000 TH" Then
+                                        ElseIf layoutPorDll = "Bematech MP-4200" Or layoutPorDll = "Bematech MP-2500" Or layoutPorDll = "MP 20 CI" Or layoutPorDll = "MP 20 MI" Or layoutPorDll = "MP 2000 CI" Or layoutPorDll = "MP 2000 TH" Or layoutPorDll = "MP 2100 TH" Or layoutPorDll = "MP 4000 TH" Then
                                             If My.Settings.Impressao_Pedido_no_Caixa.ToUpper = "MESA/DELIVERY/BALCAO" Then
                                                 If MesaComanda_.ToString.TrimStart.Count >= 2 Then
                                                     If iniciarPedido(layoutPorDll, ImpressoraGrup, "", "C:\Taltedex_\Impressoes_\ImpressaoGrupo" & GrupoPrduto & ".txt", "", "") Then
@@ -390,8 +382,8 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                                             ' This layout reads the ticket file and sends its text
                                             ' through the printer framework's print call. A return
                                             ' of 1 counts as success.
-                                            Dim foi = ""
-                                            Dim impressocom As Integer = 0
+                                            Dim textoArquivo = ""
+                                            Dim retorno As Integer = 0
                                             Dim Arquivo As String = "C:\Taltedex_\Impressoes_\ImpressaoGrupo" & GrupoPrduto & ".txt"
                                             If My.Settings.Impressao_Pedido_no_Caixa.ToUpper = "MESA/DELIVERY/BALCAO" Then
                                                 If MesaComanda_.ToString.TrimStart.Count >= 2 Then
@@ -400,35 +392,35 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                                                     If File.Exists(Arquivo) Then
                                                         Dim Leitura As StreamReader
                                                         Leitura = New StreamReader(Arquivo)
-                                                        foi = Leitura.ReadToEnd
+                                                        textoArquivo = Leitura.ReadToEnd
                                                         Leitura.Close()
                                                         FormDarumaDR700.imprimir_Imagem()
-                                                        Dim cabecalhocupom As String = ""
+                                                        Dim textoFormatado As String = ""
                                                         Dim contadorimpressao As Integer = 0
 
                                                         ' An OrientCaixa value other than the three cases
-                                                        ' leaves cabecalhocupom empty, so only the image and
+                                                        ' leaves textoFormatado empty, so only the image and
                                                         ' the feed are sent.
                                                         Select Case My.Settings.OrientCaixa
                                                             Case "Direita"
-                                                                cabecalhocupom = "<ad>" & foi & "</ad>"
+                                                                textoFormatado = "<ad>" & textoArquivo & "</ad>"
                                                             Case "Esquerda"
-                                                                cabecalhocupom = "<ae>" & foi & "</ae>"
+                                                                textoFormatado = "<ae>" & textoArquivo & "</ae>"
                                                             Case "Centro"
-                                                                cabecalhocupom = "<ce>" & foi & "</ce>"
+                                                                textoFormatado = "<ce>" & textoArquivo & "</ce>"
                                                         End Select
 
                                                         ' A TamCaixa value other than G or P leaves the
                                                         ' orientation-wrapped text unchanged.
                                                         Select Case My.Settings.TamCaixa
                                                             Case "G"
-                                                                cabecalhocupom = "<da>" & cabecalhocupom & "</da>"
+                                                                textoFormatado = "<da>" & textoFormatado & "</da>"
                                                             Case "P"
-                                                                cabecalhocupom = "<n>" & cabecalhocupom & "</n>"
+                                                                textoFormatado = "<n>" & textoFormatado & "</n>"
                                                         End Select
 
-                                                        impressocom = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(cabecalhocupom, "0")
-                                                        If impressocom = 1 Then
+                                                        retorno = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(textoFormatado, "0")
+                                                        If retorno = 1 Then
                                                             contadorimpressao = contadorimpressao + 1
                                                         Else
                                                             FalhasRegistros.RegistrosdeFalhas("Erro ao imprimir.")
@@ -443,8 +435,8 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                                                         End If
                                                         If Salto = "" Then
                                                         Else
-                                                            impressocom = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(Salto, "0")
-                                                            If impressocom = 1 Then
+                                                            retorno = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(Salto, "0")
+                                                            If retorno = 1 Then
                                                             Else
                                                                 FalhasRegistros.RegistrosdeFalhas("Erro ao saltar impressao.")
                                                             End If
@@ -453,7 +445,7 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                                                         ' The cut is sent only after the text was printed,
                                                         ' whatever the result of the feed.
                                                         If contadorimpressao > 0 Then
-                                                            CorteDeImpressaoGrupo(ImpressoraGrup, Img)
+                                                            CorteDeImpressaoGrupo(ImpressoraGrup, Modelo)
                                                         End If
                                                     Else
                                                         FalhasRegistros.RegistrosdeFalhas("Pasta não existe!")
@@ -468,30 +460,30 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                                                 If File.Exists(Arquivo) Then
                                                     Dim Leitura As StreamReader
                                                     Leitura = New StreamReader(Arquivo)
-                                                    foi = Leitura.ReadToEnd
+                                                    textoArquivo = Leitura.ReadToEnd
                                                     Leitura.Close()
                                                     FormDarumaDR700.imprimir_Imagem()
-                                                    Dim cabecalhocupom As String = ""
+                                                    Dim textoFormatado As String = ""
                                                     Dim contadorimpressao As Integer = 0
 
                                                     Select Case My.Settings.OrientCaixa
                                                         Case "Direita"
-                                                            cabecalhocupom = "<ad>" & foi & "</ad>"
+                                                            textoFormatado = "<ad>" & textoArquivo & "</ad>"
                                                         Case "Esquerda"
-                                                            cabecalhocupom = "<ae>" & foi & "</ae>"
+                                                            textoFormatado = "<ae>" & textoArquivo & "</ae>"
                                                         Case "Centro"
-                                                            cabecalhocupom = "<ce>" & foi & "</ce>"
+                                                            textoFormatado = "<ce>" & textoArquivo & "</ce>"
                                                     End Select
 
                                                     Select Case My.Settings.TamCaixa
                                                         Case "G"
-                                                            cabecalhocupom = "<da>" & cabecalhocupom & "</da>"
+                                                            textoFormatado = "<da>" & textoFormatado & "</da>"
                                                         Case "P"
-                                                            cabecalhocupom = "<n>" & cabecalhocupom & "</n>"
+                                                            textoFormatado = "<n>" & textoFormatado & "</n>"
                                                     End Select
 
-                                                    impressocom = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(cabecalhocupom, "0")
-                                                    If impressocom = 1 Then
+                                                    retorno = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(textoFormatado, "0")
+                                                    If retorno = 1 Then
                                                         contadorimpressao = contadorimpressao + 1
                                                     Else
                                                         FalhasRegistros.RegistrosdeFalhas("Erro ao imprimir.")
@@ -504,14 +496,14 @@ FROM tblProdVendido a, tblGrupoProduto b, tblproduto c
                                                     End If
                                                     If Salto = "" Then
                                                     Else
-                                                        impressocom = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(Salto, "0")
-                                                        If impressocom = 1 Then
+                                                        retorno = FormDarumaDR700.iImprimirTexto_DUAL_DarumaFramework(Salto, "0")
+                                                        If retorno = 1 Then
                                                         Else
                                                             FalhasRegistros.RegistrosdeFalhas("Erro ao saltar impressao.")
                                                         End If
                                                     End If
                                                     If contadorimpressao > 0 Then
-                                                        CorteDeImpressaoGrupo(ImpressoraGrup, Img)
+                                                        CorteDeImpressaoGrupo(ImpressoraGrup, Modelo)
                                                     End If
                                                 Else
                                                     FalhasRegistros.RegistrosdeFalhas("Pasta não existe!")

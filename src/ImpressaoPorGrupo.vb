@@ -29,7 +29,7 @@ Partial Module ImpressaoPorGrupo
     Private PrinterNameGrupo As String = My.Settings.ImpressoraGrupo
 
     Dim PrinterName As String = My.Settings.CaminhoImprCaixa
-    Dim mesaComanda2 As String = ""
+    Dim MesaComandaDel As String = ""
     Dim NomeClienteDel As String = ""
     Dim ImpressoraGrupo As String = ""
     Private seJaOuNaoImpresso As String = ""
@@ -158,7 +158,6 @@ Partial Module ImpressaoPorGrupo
         Or selecao = "MP 2000 CI" _
         Or selecao = "MP 2000 TH" _
         Or selecao = "MP 2100 TH" _
-        Or selecao = "MP 2100 TH" _
         Or selecao = "MP 4000 TH" Then
             layoutPorDll = selecao
             Return True
@@ -209,7 +208,6 @@ Partial Module ImpressaoPorGrupo
         Or selecao = "MP 2000 CI" _
         Or selecao = "MP 2000 TH" _
         Or selecao = "MP 2100 TH" _
-        Or selecao = "MP 2100 TH" _
         Or selecao = "MP 4000 TH" Then
             layoutPorDll_Caixa = selecao
             Return True
@@ -219,7 +217,7 @@ Partial Module ImpressaoPorGrupo
     ''' <summary>
     ''' Returns True when the sale has a row in the first query, even if both the table/tab and the
     ''' customer name come back empty. Returns False when no row comes back or the query fails. It
-    ''' also leaves its results in mesaComanda2 and NomeClienteDel.
+    ''' also leaves its results in MesaComandaDel and NomeClienteDel.
     ''' </summary>
     Function ConfSeComandaDelivery(ByVal codigo)
 
@@ -248,15 +246,15 @@ Partial Module ImpressaoPorGrupo
                 ' A NULL table/tab becomes an empty string, so the customer check below still
                 ' runs.
                 If Not (dr.Item("MesaComanda") Is DBNull.Value) Then
-                    mesaComanda2 = dr.Item("MesaComanda")
-                    If (mesaComanda2 = "") Then
+                    MesaComandaDel = dr.Item("MesaComanda")
+                    If (MesaComandaDel = "") Then
                     Else
                         ' A non-empty table/tab returns at once, so NomeClienteDel keeps whatever
                         ' value it had from an earlier call.
                         Return (True)
                     End If
                 Else
-                    mesaComanda2 = String.Empty
+                    MesaComandaDel = String.Empty
                 End If
 
                 ' NextResult moves to the second SELECT, the customer lookup. AndAlso stops at the
@@ -280,11 +278,10 @@ Partial Module ImpressaoPorGrupo
             ' On any failure both fields are cleared, so callers never see values left from a
             ' previous sale.
             FalhasRegistros.RegistrosdeFalhas(ex.ToString)
-            mesaComanda2 = ""
+            MesaComandaDel = ""
             NomeClienteDel = ""
             Return (False)
         Finally
-            Con.Dispose()
             Con.Dispose()
         End Try
 
@@ -311,9 +308,9 @@ Partial Module ImpressaoPorGrupo
 
             If modeloImpressora = "Perto" Then
                 StartPrintGrupo(caminhoImpressao)
-                ' This model gets its own cut sequence instead of eCut. A failure on close is
+                ' This model gets an extra line feed after eCut. A failure on close is
                 ' ignored without logging.
-                PrintCmdGrupo(Chr(27) + "i" + vbCrLf + vbLf)
+                PrintCmdGrupo(eCut & vbLf)
                 Try
                     EndPrintGrupo()
                 Catch exErrorTwo As Exception
@@ -397,7 +394,7 @@ Partial Module ImpressaoPorGrupo
 
             If ModeloImpressora = "Perto" Then
                 StartPrintCaixa(caminhoImpressao)
-                PrintCmdCaixa(caminhoImpressao, Chr(27) + "i" + vbCrLf + vbLf)
+                PrintCmdCaixa(caminhoImpressao, eCut & vbLf)
                 Try
                     EndPrintGrupo()
                 Catch exErrorTwo As Exception
