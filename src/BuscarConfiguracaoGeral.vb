@@ -58,10 +58,10 @@ Module BuscarConfiguracaoGeral
 
         ' Builds the connection from the current settings on every call, unlike the module-level
         ' strCon string.
-        Dim strCon = New SqlConnection("server = " & My.Settings.Local_Servidor & ";" & _
+        Dim conConsulta = New SqlConnection("server = " & My.Settings.Local_Servidor & ";" & _
                                "database = " & My.Settings.Nome_Banco & ";" & vbNewLine & "        uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & "")
         Dim cmdConsulta As New SqlCommand(comando)
-        cmdConsulta.Connection = strCon
+        cmdConsulta.Connection = conConsulta
         Dim ds As New DataSet
         Dim sda As New SqlDataAdapter
 
@@ -69,7 +69,7 @@ Module BuscarConfiguracaoGeral
 
             ' If Open or Fill throws, the Catch returns before any setting is touched, so all
             ' settings keep their previous values.
-            strCon.Open()
+            conConsulta.Open()
 
             sda.SelectCommand = cmdConsulta
             sda.Fill(ds, "tblConfiguracaoGeral")
@@ -81,7 +81,7 @@ Module BuscarConfiguracaoGeral
             FalhasRegistros.RegistrosdeFalhas(ex.ToString)
             Return False
         Finally
-            strCon.Close()
+            conConsulta.Close()
         End Try
 
         Dim Descricao As String = ""
@@ -387,10 +387,6 @@ Module BuscarConfiguracaoGeral
 
                     If Descricao = "env_email_Desconto_Acrescimo" Then
                         My.Settings.env_email_Desconto_Acrescimo = ds.Tables("tblConfiguracaoGeral").Rows(i1)("Definicao")
-                    End If
-
-                    If Descricao = "env_email_Destino_Desconto_Acrescimo" Then
-                        My.Settings.env_email_Destino_Desconto_Acrescimo = ds.Tables("tblConfiguracaoGeral").Rows(i1)("Definicao")
                     End If
 
                     If Descricao = "env_email_Destino_Desconto_Acrescimo" Then
@@ -742,8 +738,8 @@ Module BuscarConfiguracaoGeral
                 ' The values read back are not used after this point, so a missing row does not
                 ' change the outcome.
                 If dr.Read Then
-                    Dim ee = dr("Descricao").ToString
-                    Dim eee = dr("Definicao").ToString
+                    Dim DescricaoGravada = dr("Descricao").ToString
+                    Dim DefinicaoGravada = dr("Definicao").ToString
                 End If
 
             Catch ex As Exception
@@ -754,7 +750,6 @@ Module BuscarConfiguracaoGeral
             Finally
                 ' The Finally block disposes the connection whether the query succeeded or failed.
                 ' The open reader is ended along with it.
-                con.Dispose()
                 con.Dispose()
                 ''fecha conexao
             End Try
@@ -775,17 +770,17 @@ Module BuscarConfiguracaoGeral
         ' previous, so with several rows the last one returned supplies the header and footer.
         Dim comando As String = "select Cabecalho, Rodape from tblcabecalhorodape"
 
-        Dim strCon = New SqlConnection("server = " & My.Settings.Local_Servidor & ";" & _
+        Dim conConsulta = New SqlConnection("server = " & My.Settings.Local_Servidor & ";" & _
                                "database = " & My.Settings.Nome_Banco & ";" & vbNewLine & "        uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & "")
 
         Dim cmdConsulta As New SqlCommand(comando)
-        cmdConsulta.Connection = strCon
+        cmdConsulta.Connection = conConsulta
         Dim ds As New DataSet
         Dim sda As New SqlDataAdapter
 
         Try
 
-            strCon.Open()
+            conConsulta.Open()
 
             sda.SelectCommand = cmdConsulta
             sda.Fill(ds, "tblcabecalhorodape")
@@ -794,7 +789,7 @@ Module BuscarConfiguracaoGeral
             ' A failed query leaves the header and footer settings at their previous values.
             Return False
         Finally
-            strCon.Close()
+            conConsulta.Close()
         End Try
         Try
             Dim Descricao As String = ""
@@ -838,19 +833,19 @@ Module BuscarConfiguracaoGeral
         comando = "SELECT DescricaoImpressora,CaminhoImpressora,orientacao,tamanho FROM tblImpressoras  (NOLOCK) " & vbNewLine & _
         "        where IdComputador= @IdComputador"
 
-        Dim strCon = New SqlConnection("server = " & My.Settings.Local_Servidor & ";" & _
+        Dim conConsulta = New SqlConnection("server = " & My.Settings.Local_Servidor & ";" & _
                                "database = " & My.Settings.Nome_Banco & ";" & vbNewLine & "        uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & "")
 
         Dim cmdConsulta As New SqlCommand(comando)
         ' The machine name is passed as a parameter, so a name containing quotes cannot change the
         ' SQL text.
         cmdConsulta.Parameters.AddWithValue("@IdComputador", IdComputador)
-        cmdConsulta.Connection = strCon
+        cmdConsulta.Connection = conConsulta
         Dim ds As New DataSet
         Dim sda As New SqlDataAdapter
 
         Try
-            strCon.Open()
+            conConsulta.Open()
 
             sda.SelectCommand = cmdConsulta
             sda.Fill(ds, "tblImpressoras")
@@ -860,7 +855,7 @@ Module BuscarConfiguracaoGeral
             MessageBox.Show("Erro", "", MessageBoxButtons.OK)
             Return False
         Finally
-            strCon.Close()
+            conConsulta.Close()
         End Try
 
         Dim Descricao As String = ""

@@ -30,7 +30,7 @@ Module ImpressaoDeliveryAutomatica
     Dim strCon As String = "server = " & My.Settings.Local_Servidor & ";database = " & My.Settings.Nome_Banco &
                                         "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & ""
     Dim con As New SqlConnection(strCon)
-    Dim contadorCodSE As Integer = "0"
+    Dim contadorCodSE As Integer = 0
     Dim inserirNumeroCodSE As Integer
     Dim prn As New RawPrinterHelper
     ''' <summary>
@@ -246,10 +246,10 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                 a.CodigoProduto = b.Cod and 
                 b.TipoProduto in ('Revenda','Produzido','Adicionais','Opcionais')"
 
-                Dim cmd8 As New SqlCommand(strSqlProdPedido)
-                cmd8.Parameters.AddWithValue("@CodigoVenda", Convert.ToString(codigoVenda))
+                Dim cmdProdutos As New SqlCommand(strSqlProdPedido)
+                cmdProdutos.Parameters.AddWithValue("@CodigoVenda", Convert.ToString(codigoVenda))
 
-                cmd8.Connection = conn
+                cmdProdutos.Connection = conn
 
                 'Declara o objeto ds do tipo DataSet
                 Dim ds As New DataSet
@@ -264,7 +264,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     conn.Open()
 
                     'Definindo o comando de seleção da da classe SqlDataAdapter
-                    da.SelectCommand = cmd8
+                    da.SelectCommand = cmdProdutos
 
                     'Preenche o dataset com o resultado da consulta retornada da tabela de produtos vendidos.
                     da.Fill(ds, "tblProdVendido")
@@ -289,17 +289,15 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     Dim vlrUnit As String = ds.Tables("tblProdVendido").Rows(k).Item("ValorUnitario")
                     Dim vlrTotal As String = ds.Tables("tblProdVendido").Rows(k).Item("Valortotal")
                     Dim obs As String = ds.Tables("tblProdVendido").Rows(k).Item("Obs").ToString
-                    Dim quant_len As Double = quant
                     ' Example: quant 2, vlrUnit "12,50", vlrTotal "25,00" give "2 / 12,50 / 25,00"
                     ' (17 characters). That many spaces plus one are put in front, so the values
                     ' sit toward the right.
-                    Dim quantValores As String = quant_len & " / " & vlrUnit & " / " & vlrTotal & ""
-                    Dim stc As String = "                                          "
-                    ' stc has 42 spaces. A quantValores longer than 42 characters makes Substring
+                    Dim quantValores As String = quant & " / " & vlrUnit & " / " & vlrTotal & ""
+                    Dim EspacoD As String = "                                          "
+                    ' EspacoD has 42 spaces. A quantValores longer than 42 characters makes Substring
                     ' throw, and the receipt returns False.
-                    Dim subString As String = stc.Substring(0, Linq.Enumerable.Count(quantValores))
+                    Dim subString As String = EspacoD.Substring(0, Linq.Enumerable.Count(quantValores))
                     Dim QuantVlrUnit As String = subString + " " + quantValores
-                    Dim test As Double = Replace(quant, ",", ".")
                     Dim pulo As String = ""
                     If My.Settings.LinhaPontilhadaEntreProdutospedido.ToUpper = "SIM" Then If contaritem > 1 Then pulo = vbCrLf + "------------------------------" + vbCrLf Else pulo = vbCrLf + vbCrLf Else pulo = ""
                     arquivo.Write(pulo)
@@ -310,10 +308,10 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                         arquivo.WriteLine(" - " & obs)
                         arquivo.WriteLine(QuantVlrUnit)
                     Else
-                        Dim quantTotal As String = quant_len & " / " & vlrTotal
+                        Dim quantTotal As String = quant & " / " & vlrTotal
                         arquivo.WriteLine(contaritem & " - " & codigoProduto & " / " & Editar_Texto.ObterStringSemAcentosECaracteresEspeciais(descricao))
                         arquivo.WriteLine(" - " & obs)
-                        arquivo.WriteLine(stc.Substring(0, Linq.Enumerable.Count(quantTotal)) + " " + quantTotal)
+                        arquivo.WriteLine(EspacoD.Substring(0, Linq.Enumerable.Count(quantTotal)) + " " + quantTotal)
                     End If
 
                     arquivo.WriteLine("------------------------------------------")
@@ -329,7 +327,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
 
                 Return True
             End If
-        Catch mysqlex As Exception
+        Catch ex As Exception
         Finally
             ' Runs on every exit, including the early Return False after a failed open, so the
             ' file and the module connection are always closed.
@@ -433,10 +431,10 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                 a.CodigoProduto = b.Cod and 
                 b.TipoProduto in ('Revenda','Produzido','Adicionais','Opcionais')"
 
-                Dim cmd8 As New SqlCommand(strSqlProdPedido)
-                cmd8.Parameters.AddWithValue("@CodigoVenda", Convert.ToString(codigoVenda))
+                Dim cmdProdutos As New SqlCommand(strSqlProdPedido)
+                cmdProdutos.Parameters.AddWithValue("@CodigoVenda", Convert.ToString(codigoVenda))
 
-                cmd8.Connection = conn
+                cmdProdutos.Connection = conn
 
                 'Declara o objeto ds do tipo DataSet
                 Dim ds As New DataSet
@@ -448,7 +446,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     conn.Open()
 
                     'Definindo o comando de seleção da da classe SqlDataAdapter
-                    da.SelectCommand = cmd8
+                    da.SelectCommand = cmdProdutos
 
                     'Preenche o dataset com o resultado da consulta retornada da tabela de produtos vendidos.
                     da.Fill(ds, "tblProdVendido")
@@ -473,12 +471,10 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     Dim vlrTotal As String = ds.Tables("tblProdVendido").Rows(k).Item("Valortotal")
                     Dim obs As String = ds.Tables("tblProdVendido").Rows(k).Item("Obs").ToString
 
-                    Dim quant_len As Double = quant
-                    Dim quantValores As String = quant_len & " / " & vlrUnit & " / " & vlrTotal & ""
-                    Dim stc As String = "                                          "
-                    Dim subString As String = stc.Substring(0, Linq.Enumerable.Count(quantValores))
+                    Dim quantValores As String = quant & " / " & vlrUnit & " / " & vlrTotal & ""
+                    Dim EspacoD As String = "                                          "
+                    Dim subString As String = EspacoD.Substring(0, Linq.Enumerable.Count(quantValores))
                     Dim QuantVlrUnit As String = subString + " " + quantValores
-                    Dim test As Double = Replace(quant, ",", ".")
                     Dim pulo As String = ""
                     If My.Settings.LinhaPontilhadaEntreProdutospedido.ToUpper = "SIM" Then If contaritem > 1 Then pulo = vbCrLf + "------------------------------" + vbCrLf Else pulo = vbCrLf + vbCrLf Else pulo = ""
                     arquivo.Write(pulo)
@@ -489,10 +485,10 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                         arquivo.WriteLine(" - " & obs)
                         arquivo.WriteLine(QuantVlrUnit)
                     Else
-                        Dim quantTotal As String = quant_len & " / " & vlrTotal
+                        Dim quantTotal As String = quant & " / " & vlrTotal
                         arquivo.WriteLine(contaritem & " - " & codigoProduto & " / " & Editar_Texto.ObterStringSemAcentosECaracteresEspeciais(descricao))
                         arquivo.WriteLine(" - " & Editar_Texto.ObterStringSemAcentosECaracteresEspeciais(obs))
-                        arquivo.WriteLine(stc.Substring(0, Linq.Enumerable.Count(quantTotal)) + " " + quantTotal)
+                        arquivo.WriteLine(EspacoD.Substring(0, Linq.Enumerable.Count(quantTotal)) + " " + quantTotal)
                     End If
 
                     arquivo.WriteLine("------------------------------------------")
@@ -508,7 +504,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
 
                 Return True
             End If
-        Catch mysqlex As Exception
+        Catch ex As Exception
         Finally
             arquivo.Close()
             con.Close()
@@ -536,7 +532,6 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
             End If
             If QuantVias > 0 Then
                 Dim contVias As Integer = My.Settings.Vias_Impressao_Delivery
-                contVias = My.Settings.Vias_Impressao_Delivery
                 For i As Integer = 1 To contVias
                     Try
                         'Realiza Seleção da Impressora.
@@ -577,7 +572,6 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                                                 Loop
                                             Case Else
                                                 Do Until line = Nothing
-                                                    Dim line2 As String = line
                                                     If pedidoNaImpressora = "" Then
                                                         pedidoNaImpressora = line
                                                     Else
@@ -706,7 +700,6 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
 
                     Catch ex As Exception
                         ' Any error inside a copy stops the loop and returns False.
-                        Dim resul2 As String = ex.ToString
                         Return False
                     End Try
                 Next
@@ -714,7 +707,6 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
             End If
 
         Catch ex As Exception
-            Dim retulr As String = ex.ToString
         End Try
         Return False
     End Function
@@ -791,7 +783,6 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                                     Loop
                                 Case Else
                                     Do Until line = Nothing
-                                        Dim line2 As String = line
                                         If pedidoNaImpressora = "" Then
                                             pedidoNaImpressora = line
                                         Else

@@ -130,7 +130,7 @@ and d.CodigoVenda = a.CodigoVenda  and (ContadorImpressao is null or ContadorImp
                 Try
                     ' The poll stamp is "p" plus yyMMddHHmmss, 13 characters in all. It starts the
                     ' trace string printed in each ticket footer.
-                    Dim valor = "p" & Now.ToString("yyMMddHHmmss")
+                    Dim HoraImpressao = "p" & Now.ToString("yyMMddHHmmss")
                     ' These columns are not wrapped in isnull in the query: CodigoVenda,
                     ' NumeroAberturaCaixa, NomeUsuario, ValorTotalProduto, TipoVenda, MesaComanda,
                     ' NomeClienteMesa and HorasPedido. A NULL in any of them throws here, and the
@@ -202,7 +202,7 @@ and d.CodigoVenda = a.CodigoVenda  and (ContadorImpressao is null or ContadorImp
                             Buscandoiimpressao = "s"
                         End If
                         If Buscandoiimpressao = "s" Then
-                            Buscar_ImpressaoNormalGrupo(codigovenda, NumeroAberturaCaixa_, NomeUsuario_, NomeVendedor_, ValorTotalProduto_, TipoVenda_, CodCliente_, Entregador_, SituacaoDelivery_, AtendDelivery_, EnderecoEntreg_, TaxaEntrega_, SetorEntrega_, CodigoEntregador_, ObsVenda_, MesaComanda_, NomeClienteMesa_, Data_Pedido_, Horas_, valor)
+                            Buscar_ImpressaoNormalGrupo(codigovenda, NumeroAberturaCaixa_, NomeUsuario_, NomeVendedor_, ValorTotalProduto_, TipoVenda_, CodCliente_, Entregador_, SituacaoDelivery_, AtendDelivery_, EnderecoEntreg_, TaxaEntrega_, SetorEntrega_, CodigoEntregador_, ObsVenda_, MesaComanda_, NomeClienteMesa_, Data_Pedido_, Horas_, HoraImpressao)
                         End If
                     Else
                         ' With ImpressoesMultiplas "Sim", a tipoImpressaoGrupo other than
@@ -212,7 +212,7 @@ and d.CodigoVenda = a.CodigoVenda  and (ContadorImpressao is null or ContadorImp
                             If My.Settings.tipoImpressaoGrupo = "Resumida" Then ImpressaoProdutoSeparado(codigovenda, NumeroAberturaCaixa_, NomeUsuario_, NomeVendedor_, ValorTotalProduto_, TipoVenda_, CodCliente_, Entregador_, SituacaoDelivery_, AtendDelivery_, EnderecoEntreg_, TaxaEntrega_, SetorEntrega_, CodigoEntregador_, ObsVenda_, MesaComanda_, NomeClienteMesa_, Data_Pedido_, Horas_)
 
                         Else
-                            ImpressaoPorGrupo.SelecionarImpressaoGrupo(codigovenda, NumeroAberturaCaixa_, NomeUsuario_, NomeVendedor_, ValorTotalProduto_, TipoVenda_, CodCliente_, Entregador_, SituacaoDelivery_, AtendDelivery_, EnderecoEntreg_, TaxaEntrega_, SetorEntrega_, CodigoEntregador_, ObsVenda_, MesaComanda_, NomeClienteMesa_, Data_Pedido_, Horas_, valor)
+                            ImpressaoPorGrupo.SelecionarImpressaoGrupo(codigovenda, NumeroAberturaCaixa_, NomeUsuario_, NomeVendedor_, ValorTotalProduto_, TipoVenda_, CodCliente_, Entregador_, SituacaoDelivery_, AtendDelivery_, EnderecoEntreg_, TaxaEntrega_, SetorEntrega_, CodigoEntregador_, ObsVenda_, MesaComanda_, NomeClienteMesa_, Data_Pedido_, Horas_, HoraImpressao)
                         End If
 
                     End If
@@ -346,7 +346,7 @@ select Id, TipoImpressao, Cabecalho, Corpo, Rodape from tblImpressao where Impre
             Dim contagem As Integer = 0
             Dim impressaoCompleta As String = ""
 
-            Dim conGerarDuplicatas As New SqlConnection("server = " & My.Settings.Local_Servidor & ";database = " & My.Settings.Nome_Banco & "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & "")
+            Dim conGrupos As New SqlConnection("server = " & My.Settings.Local_Servidor & ";database = " & My.Settings.Nome_Banco & "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & "")
             ' Both branches must return the same column names, because the loop below reads them
             ' by name without knowing which branch ran. @QtdCliente counts the tblCliente rows
             ' matching the sale's CodCliente; when it is above zero, the client's address columns
@@ -423,18 +423,18 @@ FROM tblGrupoProduto  (NOLOCK) a, tblProdVendido  (NOLOCK) b, tblProduto  (NOLOC
 and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> '0'  "
 
             Dim Cmd As New SqlCommand(strCmdSalvar)
-            Cmd.Connection = conGerarDuplicatas
+            Cmd.Connection = conGrupos
             Cmd.Parameters.AddWithValue("@CodigoVendaParam", Convert.ToString(codigo))
             Cmd.Parameters.AddWithValue("@NomeVendedor", Convert.ToString(NomeVendedor_))
             Dim dataSet As New DataSet
             Dim Adapter As New SqlClient.SqlDataAdapter
             Try
-                conGerarDuplicatas.Open()
+                conGrupos.Open()
                 Adapter.SelectCommand = Cmd
                 Adapter.Fill(dataSet, "tblGrupoProduto")
-                conGerarDuplicatas.Close()
+                conGrupos.Close()
             Catch ex As Exception
-                conGerarDuplicatas.Dispose()
+                conGrupos.Dispose()
                 dataSet.Dispose()
                 Adapter.Dispose()
             End Try
@@ -468,7 +468,7 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                     Dim Complemento_ As String = ""
                     Dim Telefone As String = ""
                     Dim Celular As String = ""
-                    Dim definir_saltoCorte_ As Double = 0
+                    Dim QtdProdutosGrupo As Double = 0
                     If QtdCliente > 0 Then
 
                         CodNomeGrupo_ = dataSet.Tables("tblGrupoProduto").Rows(CrEntr)("Cod")
@@ -586,7 +586,7 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                     Dim ImpressoraGrupo_ As String = CarregarListaDeImpressoras(GrupoProduto_, CodNomeGrupo_, codigo, NomeVendedor_)
                     If ImpressoraGrupo_ <> "" Then
                         Dim cod_produto As String = ""
-                        Dim CodVenda As String = vbCrLf & " data e hora consulta e Impressao: " & Now.ToString("dd/MM/yyyy HH:mm:ss")
+                        Dim DataHoraPedidoGrupo As String = vbCrLf & " data e hora consulta e Impressao: " & Now.ToString("dd/MM/yyyy HH:mm:ss")
 
                         Dim con = New SqlConnection("server = " & My.Settings.Local_Servidor & ";database = " & My.Settings.Nome_Banco & "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & "")
                         ' The SELECT and the UPDATE run in one batch, so these items are marked
@@ -602,7 +602,7 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
 
 
                         update tblProdVendido set Impresso='sim', ContadorImpressao = isnull(ContadorImpressao, 0) + 1, 
-                        Historico = (isnull(Historico,'') + '' + '" & CodVenda & "') 
+                        Historico = (isnull(Historico,'') + '' + '" & DataHoraPedidoGrupo & "') 
                         from tblProdVendido (NOLOCK)  
                         where cod in (" & ImpressoraGrupo_ & ") "
                         If My.Settings.Unificar_produtoIgualPedidos.ToUpper = "SIM" Then
@@ -632,10 +632,10 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                             Dim Impresso As String = dtbs.Tables("tblProdVendido").Rows(CntProd)("Impresso")
                             Dim Valorunitario As Double = dtbs.Tables("tblProdVendido").Rows(CntProd)("ValorUnitario")
                             Dim Valortotal As Double = dtbs.Tables("tblProdVendido").Rows(CntProd)("ValorTotal")
-                            Dim Impritancaoproduto As String = dtbs.Tables("tblProdVendido").Rows(CntProd)("DataHoraAtualizacao")
+                            Dim DataHoraAtualizacao As String = dtbs.Tables("tblProdVendido").Rows(CntProd)("DataHoraAtualizacao")
                             ' Adds every listed item's quantity, including items skipped as
                             ' already printed. For example, 2 and 1.5 give a product count of 3.5.
-                            definir_saltoCorte_ = definir_saltoCorte_ + Qtd_
+                            QtdProdutosGrupo = QtdProdutosGrupo + Qtd_
                             ' Example: quantity 2, unit 10.00 and total 20.00 give "2 / 10.00 /
                             ' 20.00", which is 17 characters. The line is then indented by 17
                             ' spaces plus one. The decimal separator follows the current culture.
@@ -673,7 +673,7 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                                     ' item of quantity 3 sends three copies.
                                     If ImpressaoUnitaria.ToUpper = "UND" Then
                                         Dim Contador As Double = Qtd_
-                                        Dim Qtd_12 As Double = 1
+                                        Dim QtdImpressa As Double = 1
                                         Dim ImpressaocompletaUnd As String = ""
                                         Dim ImpressaocompletaUnd1 As String = "cabecalho:" & vbCrLf
 
@@ -687,8 +687,8 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                                         ' The hour on unit tickets is the item's own
                                         ' DataHoraAtualizacao, converted from its text using the
                                         ' current culture.
-                                        Dim Impritancaoproduto_ As DateTime = Impritancaoproduto
-                                        ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & Texto_comanda & vbCrLf & "Data: " & Data_ & "     " & "Hora: " & Impritancaoproduto_.ToString("HH:mm:ss") & vbCrLf & "Numero Venda:   " & codigo & vbCrLf & "" & ImpressaocompletaUnd & vbCrLf & "Atendente: " & NomeVendedor_
+                                        Dim DataHoraAtualizacao_ As DateTime = DataHoraAtualizacao
+                                        ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & Texto_comanda & vbCrLf & "Data: " & Data_ & "     " & "Hora: " & DataHoraAtualizacao_.ToString("HH:mm:ss") & vbCrLf & "Numero Venda:   " & codigo & vbCrLf & "" & ImpressaocompletaUnd & vbCrLf & "Atendente: " & NomeVendedor_
 
                                         If CodigoVenda_ = "" Then
                                             If ObsVenda_ <> "" Then
@@ -709,18 +709,18 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                                             ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "produtos:"
 
                                             If My.Settings.Imprimir_Codigo_Produto_Pedido = "Sim" Then
-                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PC-Codigo Produto: " & CodgiProduto.ToString & vbCrLf & "PQ-Quantidade:   " & Qtd_12.ToString & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "-----------------------------------------"
+                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PC-Codigo Produto: " & CodgiProduto & vbCrLf & "PQ-Quantidade:   " & QtdImpressa.ToString & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "-----------------------------------------"
                                             Else
 
-                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PQ-Quantidade:   " & Qtd_12 & vbCrLf & "-----------------------------------------"
+                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PQ-Quantidade:   " & QtdImpressa & vbCrLf & "-----------------------------------------"
                                             End If
                                         Else
                                             ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "produtos:"
                                             If My.Settings.Imprimir_Codigo_Produto_Pedido = "Sim" Then
-                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PC-Codigo Produto: " & CodgiProduto & vbCrLf & "PQ-Quantidade:   " & Qtd_12 & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PO-obs: " & Obs_ & vbCrLf & "-----------------------------------------"
+                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PC-Codigo Produto: " & CodgiProduto & vbCrLf & "PQ-Quantidade:   " & QtdImpressa & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PO-obs: " & Obs_ & vbCrLf & "-----------------------------------------"
                                             Else
 
-                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PQ-Quantidade:   " & Qtd_12 & vbCrLf & "PO-obs: " & Obs_ & vbCrLf & "-----------------------------------------"
+                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PQ-Quantidade:   " & QtdImpressa & vbCrLf & "PO-obs: " & Obs_ & vbCrLf & "-----------------------------------------"
                                             End If
 
                                         End If
@@ -744,8 +744,7 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                                         Next i
                                         ImpressaocompletaUnd1 = ""
                                     ElseIf ImpressaoUnitaria.ToUpper = "SIM" Then
-                                        Dim Contador As Double = Qtd_
-                                        Dim Qtd_12 As Double = Qtd_
+                                        Dim QtdImpressa As Double = Qtd_
                                         Dim ImpressaocompletaUnd As String = ""
                                         Dim ImpressaocompletaUnd1 As String = "cabecalho:" & vbCrLf
 
@@ -756,8 +755,8 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                                                 ImpressaocompletaUnd1 = vbCrLf & ImpressaocompletaUnd1
                                             Next
                                         End If
-                                        Dim Impritancaoproduto_ As DateTime = Impritancaoproduto
-                                        ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & Texto_comanda & vbCrLf & "Data: " & Data_ & "     " & "Hora: " & Impritancaoproduto_.ToString("HH:mm:ss") & vbCrLf & "Numero Venda:   " & codigo & vbCrLf & "" & ImpressaocompletaUnd & vbCrLf & "Atendente: " & NomeVendedor_
+                                        Dim DataHoraAtualizacao_ As DateTime = DataHoraAtualizacao
+                                        ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & Texto_comanda & vbCrLf & "Data: " & Data_ & "     " & "Hora: " & DataHoraAtualizacao_.ToString("HH:mm:ss") & vbCrLf & "Numero Venda:   " & codigo & vbCrLf & "" & ImpressaocompletaUnd & vbCrLf & "Atendente: " & NomeVendedor_
 
                                         If CodigoVenda_ = "" Then
                                             If ObsVenda_ <> "" Then
@@ -777,19 +776,19 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                                             ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "produtos:"
 
                                             If My.Settings.Imprimir_Codigo_Produto_Pedido = "Sim" Then
-                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PC-Codigo Produto: " & CodgiProduto.ToString & vbCrLf & "PQ-Quantidade:   " & Qtd_12.ToString & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "-----------------------------------------"
+                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PC-Codigo Produto: " & CodgiProduto & vbCrLf & "PQ-Quantidade:   " & QtdImpressa.ToString & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "-----------------------------------------"
                                             Else
 
-                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PQ-Quantidade:   " & Qtd_12 & vbCrLf & "-----------------------------------------"
+                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PQ-Quantidade:   " & QtdImpressa & vbCrLf & "-----------------------------------------"
                                             End If
                                         Else
                                             ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "produtos:"
 
                                             If My.Settings.Imprimir_Codigo_Produto_Pedido = "Sim" Then
-                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PC-Codigo Produto: " & CodgiProduto & vbCrLf & "PQ-Quantidade:   " & Qtd_12 & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PO-obs: " & Obs_ & vbCrLf & "-----------------------------------------"
+                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PC-Codigo Produto: " & CodgiProduto & vbCrLf & "PQ-Quantidade:   " & QtdImpressa & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PO-obs: " & Obs_ & vbCrLf & "-----------------------------------------"
                                             Else
 
-                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PQ-Quantidade:   " & Qtd_12 & vbCrLf & "PO-obs: " & Obs_ & vbCrLf & "-----------------------------------------"
+                                                ImpressaocompletaUnd1 = ImpressaocompletaUnd1 & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PQ-Quantidade:   " & QtdImpressa & vbCrLf & "PO-obs: " & Obs_ & vbCrLf & "-----------------------------------------"
                                             End If
 
                                         End If
@@ -814,21 +813,19 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                                     Else
                                         Try
                                             contagem = contagem + 1
-                                            Dim Contador As Double = Qtd_
-                                            Dim Qtd_12 As Double = Qtd_
-                                            impressaoCompleta = impressaoCompleta
+                                            Dim QtdImpressa As Double = Qtd_
                                             If Obs_ = "" Then
                                                 If My.Settings.Imprimir_Codigo_Produto_Pedido = "Sim" Then
 
-                                                    impressaoCompleta = impressaoCompleta & vbCrLf & "PC-Codigo Produto: " & CodgiProduto & vbCrLf & "PQ-Quantidade:   " & Qtd_12 & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "-----------------------------------------"
+                                                    impressaoCompleta = impressaoCompleta & vbCrLf & "PC-Codigo Produto: " & CodgiProduto & vbCrLf & "PQ-Quantidade:   " & QtdImpressa & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "-----------------------------------------"
                                                 Else
-                                                    impressaoCompleta = impressaoCompleta & vbCrLf & "Produto: " & DescProduto & vbCrLf & "Quantidade:   " & Qtd_12 & vbCrLf & "-----------------------------------------"
+                                                    impressaoCompleta = impressaoCompleta & vbCrLf & "Produto: " & DescProduto & vbCrLf & "Quantidade:   " & QtdImpressa & vbCrLf & "-----------------------------------------"
                                                 End If
                                             Else
                                                 If My.Settings.Imprimir_Codigo_Produto_Pedido = "Sim" Then
-                                                    impressaoCompleta = impressaoCompleta & vbCrLf & "PC-Codigo Produto: " & CodgiProduto & vbCrLf & "PQ-Quantidade:   " & Qtd_12 & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PO-obs: " & Obs_ & vbCrLf & "-----------------------------------------"
+                                                    impressaoCompleta = impressaoCompleta & vbCrLf & "PC-Codigo Produto: " & CodgiProduto & vbCrLf & "PQ-Quantidade:   " & QtdImpressa & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PO-obs: " & Obs_ & vbCrLf & "-----------------------------------------"
                                                 Else
-                                                    impressaoCompleta = impressaoCompleta & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PQ-Quantidade:   " & Qtd_12 & vbCrLf & "PO-obs: " & Obs_ & vbCrLf & "-----------------------------------------"
+                                                    impressaoCompleta = impressaoCompleta & vbCrLf & "PD-Produto: " & DescProduto & vbCrLf & "PQ-Quantidade:   " & QtdImpressa & vbCrLf & "PO-obs: " & Obs_ & vbCrLf & "-----------------------------------------"
                                                 End If
 
                                             End If
@@ -842,9 +839,8 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
                                                 Dim Contador_ As Integer = 0
                                                 If Contador_ < 1 Then Contador_ = 1
                                                 For i = 0 To Contador_ - 1 Step 1
-                                                    Dim Impritancaoproduto_ As DateTime = Impritancaoproduto
-                                                    Dim Impressao_ As String = "cabecalho:" & vbCrLf & My.Settings.CabecalhoPedidoUnitario & vbCrLf & "    " & "Numero Venda:   " & codigo & " Hora:" & Impritancaoproduto_.ToString("HH:mm:ss") & vbCrLf & "Atendente: " & NomeVendedor_ & vbCrLf & "    " & MesaComanda_ & " - " & NomeClienteMesa_
-                                                    Dim ValorProduto As Double = Qtd_
+                                                    Dim DataHoraAtualizacao_ As DateTime = DataHoraAtualizacao
+                                                    Dim Impressao_ As String = "cabecalho:" & vbCrLf & My.Settings.CabecalhoPedidoUnitario & vbCrLf & "    " & "Numero Venda:   " & codigo & " Hora:" & DataHoraAtualizacao_.ToString("HH:mm:ss") & vbCrLf & "Atendente: " & NomeVendedor_ & vbCrLf & "    " & MesaComanda_ & " - " & NomeClienteMesa_
                                                     Dim impressaoCompletaProduto As String = "PD- 1 - " & DescProduto
 
                                                     If Obs_ = "" Then
@@ -897,7 +893,7 @@ and (ContadorImpressao is null or ContadorImpressao = 0) and b.codigoproduto <> 
 
                             impressaoCompleta = impressaoCompleta & vbCrLf & "rodapé:"
                             If My.Settings.QtdprodutoVendidoCupom = "Sim" Then
-                                impressaoCompleta = impressaoCompleta & vbCrLf & "Qtd de produto: " & definir_saltoCorte_ & vbCrLf
+                                impressaoCompleta = impressaoCompleta & vbCrLf & "Qtd de produto: " & QtdProdutosGrupo & vbCrLf
                             End If
                             impressaoCompleta = impressaoCompleta & vbCrLf & "rodapé:" & vbCrLf & ImpritancaoGrupo & vbCrLf & "|f" & Now.ToString("yyMMddHHmmss")
 
@@ -1118,7 +1114,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
 
                 Impressao_ &= vbCrLf & "DadosdoCliente:" & vbCrLf & "Codigo da Venda: " & codigodavenda & vbCrLf & "Data: " & Data_Pedido_ & "Hora: " & hora_pedido & vbCrLf & "Cliente: " & NomeCliente_ & vbCrLf & "Endereço:   " & EnderecoEntreg_ & vbCrLf & "Numero: " & NumeroCliente_ & "  Bairro: " & BairroCliente_ & vbCrLf & "Cidade: " & CidadeCliente_ & "  Estado: " & EstadoCliente_ & vbCrLf & "Referencia: " & ObsCliente_ & vbCrLf & "Telefone: " & TelefoneCliente_ & "  Celular: " & celularCliente_ & vbCrLf & "Atendente:  " & AtendDelivery_ & vbCrLf & "------------------------------------------"
 
-                Dim CodVenda As String = vbCrLf & " data e hora consulta e Impressao: " & Now.ToString("dd/MM/yyyy HH:mm:ss")
+                Dim DataHoraPedidoGrupo As String = vbCrLf & " data e hora consulta e Impressao: " & Now.ToString("dd/MM/yyyy HH:mm:ss")
                 Dim con = New SqlConnection("server = " & My.Settings.Local_Servidor & ";database = " & My.Settings.Nome_Banco & "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & "")
                 ' The SELECT lists every item in those states, printed or not. The UPDATE marks
                 ' every item of the sale whose Impresso is not 'sim', with no filter on Situacao
@@ -1132,7 +1128,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
 
 
                 update tblProdVendido set Impresso='sim', ContadorImpressao = isnull(ContadorImpressao, 0) + 1, 
-                        Historico = (isnull(Historico,'') + '' + '" & CodVenda & "') 
+                        Historico = (isnull(Historico,'') + '' + '" & DataHoraPedidoGrupo & "') 
                         from tblProdVendido (NOLOCK)  
                         where  CodigoVenda = @CodigoVenda and Impresso <> 'sim'"
                 Dim Cmd As New SqlCommand(strSQL_Produto)
@@ -1158,14 +1154,12 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     Dim VlorUnit_Produto As String = dataSet.Tables("tblProdVendido").Rows(i)("ValorUnitario")
                     Dim VlorTotal_Produto As String = dataSet.Tables("tblProdVendido").Rows(i)("Valortotal")
                     Dim Ident_Pedido As String = dataSet.Tables("tblProdVendido").Rows(i)("Obs").ToString
-                    Dim QuantidadeVenda_ As Double = QTD_Produto
 
-                    Dim ProdValor As String = QuantidadeVenda_ & " / " & VlorUnit_Produto & " / " & VlorTotal_Produto
+                    Dim ProdValor As String = QTD_Produto & " / " & VlorUnit_Produto & " / " & VlorTotal_Produto
                     Dim EspacoD As String = "                                          "
                     Dim IdCont_ As Integer = ProdValor.Count
                     Dim EspacoDId As String = EspacoD.Substring(0, IdCont_)
                     Dim obsProdAddpedidoimpresso As String = EspacoDId & " " & ProdValor
-                    Dim QuantidadeVenda_Calc As Double = Replace(QTD_Produto, ",", ".")
                     Dim Separar_Delivery As String = ""
                     If My.Settings.LinhaPontilhadaEntreProdutospedido.ToUpper = "SIM" Then
                         If ContagemProdutos > 1 Then
@@ -1181,7 +1175,7 @@ where c.CodigoVenda = @CodigoVenda and Situacao in ('Gravado','IncluidoCupom','F
                     If My.Settings.Imprimir_Valor_Unit_Entrega = "Sim" Then
                         Impressao_ &= vbCrLf & ContagemProdutos & " - " & CodProduto & " / " & DescProduto & vbCrLf & " - " & Ident_Pedido & vbCrLf & obsProdAddpedidoimpresso
                     Else
-                        Dim ProdTotal As String = QuantidadeVenda_ & " / " & VlorTotal_Produto
+                        Dim ProdTotal As String = QTD_Produto & " / " & VlorTotal_Produto
                         Impressao_ &= vbCrLf & ContagemProdutos & " - " & CodProduto & " / " & DescProduto & vbCrLf & " - " & Ident_Pedido & vbCrLf & EspacoD.Substring(0, ProdTotal.Count) & " " & ProdTotal
                     End If
 
