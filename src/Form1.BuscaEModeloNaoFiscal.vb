@@ -135,7 +135,7 @@ Partial Public Class Form1
         SenhaLocal = txtSenhaLocal.Text
         Dim myConnString As String = _
         "server = " + ServidorLocal + ";database = " + BancoLocal + ";
-        uid = " + UsuarioLocal + "; pwd = " + SenhaLocal + "" + "" + ""
+        uid = " + UsuarioLocal + "; pwd = " + SenhaLocal
         Dim sSQL As String = "SELECT name FROM sys.databases WHERE name = @nome"
         con_Local = New SqlConnection(myConnString)
         Cmd_Local = New SqlCommand(sSQL, con_Local)
@@ -342,9 +342,9 @@ Partial Public Class Form1
                     ' FonteRodape. Otherwise a line is drawn from PrimeiraColuna_ to Bobina and
                     ' the position moves down 5.
                     If ComandoCorte_ = "s" Then
-                        Dim LinhaEstrela As String
-                        LinhaEstrela = "-----------------------------------------"
-                        e.Graphics.DrawString(LinhaEstrela, FonteRodape, Brushes.Black, 5, Linha_, New StringFormat)
+                        Dim LinhaTracejada As String
+                        LinhaTracejada = "-----------------------------------------"
+                        e.Graphics.DrawString(LinhaTracejada, FonteRodape, Brushes.Black, 5, Linha_, New StringFormat)
                         Linha_ += (FonteRodape.Height + 2)
                     Else
                         e.Graphics.DrawLine(CanetaDaImpressora, PrimeiraColuna_, Linha_, Bobina, Linha_)
@@ -396,9 +396,9 @@ Partial Public Class Form1
             Try
                 If LinhaTexto.Length >= 3 AndAlso LinhaTexto.Substring(0, 3) = "---" Then
                     If ComandoCorte_ = "s" Then
-                        Dim LinhaEstrela As String
-                        LinhaEstrela = "-----------------------------------------"
-                        e.Graphics.DrawString(LinhaEstrela, FonteRodape, Brushes.Black, 5, Linha_, New StringFormat)
+                        Dim LinhaTracejada As String
+                        LinhaTracejada = "-----------------------------------------"
+                        e.Graphics.DrawString(LinhaTracejada, FonteRodape, Brushes.Black, 5, Linha_, New StringFormat)
                         Linha_ += (FonteRodape.Height + 2)
                     Else
                         e.Graphics.DrawLine(CanetaDaImpressora, PrimeiraColuna_, Linha_, Bobina, Linha_)
@@ -445,9 +445,9 @@ Partial Public Class Form1
                 If LinhaTexto.Length >= 3 AndAlso LinhaTexto.Substring(0, 3) = "---" Then
 
                     If ComandoCorte_ = "s" Then
-                        Dim LinhaEstrela As String
-                        LinhaEstrela = "-----------------------------------------"
-                        e.Graphics.DrawString(LinhaEstrela, FonteRodape, Brushes.Black, 5, Linha_, New StringFormat)
+                        Dim LinhaTracejada As String
+                        LinhaTracejada = "-----------------------------------------"
+                        e.Graphics.DrawString(LinhaTracejada, FonteRodape, Brushes.Black, 5, Linha_, New StringFormat)
                         Linha_ += (FonteRodape.Height + 2)
                     Else
                         e.Graphics.DrawLine(CanetaDaImpressora, PrimeiraColuna_, Linha_, Bobina, Linha_)
@@ -508,9 +508,9 @@ Partial Public Class Form1
                 If LinhaTexto.Length >= 3 AndAlso LinhaTexto.Substring(0, 3) = "---" Then
 
                     If ComandoCorte_ = "s" Then
-                        Dim LinhaEstrela As String
-                        LinhaEstrela = "-----------------------------------------"
-                        e.Graphics.DrawString(LinhaEstrela, FonteRodape, Brushes.Black, 5, Linha_, New StringFormat)
+                        Dim LinhaTracejada As String
+                        LinhaTracejada = "-----------------------------------------"
+                        e.Graphics.DrawString(LinhaTracejada, FonteRodape, Brushes.Black, 5, Linha_, New StringFormat)
                         Linha_ += (FonteRodape.Height + 2)
                     Else
                         e.Graphics.DrawLine(CanetaDaImpressora, PrimeiraColuna_, Linha_, Bobina, Linha_)

@@ -82,11 +82,9 @@ Partial Public Class Form1
                     End If
 
                 ElseIf Linhatexto.Substring(0, 3) = "PQ-" Then
-                    Dim caracteres As String = Linhatexto
-                    Dim caracter As String = caracteres.Remove(0, 3)
+                    Dim caracter As String = Linhatexto.Remove(0, 3)
 
                     Dim FonteItem As Font
-                    Dim TextoTruncado As String = caracter
                     ' PQ- lines use the description size and bold flag, not settings of their own.
                     FonteItem = New Font("Arial", TamDescProduto_, FontStyle.Bold, GraphicsUnit.Point)
 
@@ -102,22 +100,19 @@ Partial Public Class Form1
                     Dim myBrush As New SolidBrush(System.Drawing.Color.Black)
                     Dim myRect As New RectangleF(e.PageBounds.X, e.PageBounds.Y, LarguraPapel_ - (LarguraPapel_ / 10), e.PageBounds.Height)
 
-                    Dim TextoMudanca As Integer = PrimeiraColuna_
                     ' X becomes 2 * PageBounds.X + PrimeiraColuna_. With PageBounds.X = 0 the text
                     ' starts at the first column, the same as the calls that pass PrimeiraColuna_
                     ' directly.
-                    myRect.X += myRect.X + TextoMudanca
+                    myRect.X += myRect.X + PrimeiraColuna_
 
                     myRect.Y += Linha_
-                    e.Graphics.DrawString(TextoTruncado, FonteItem, myBrush, myRect, AlinharString)
+                    e.Graphics.DrawString(caracter, FonteItem, myBrush, myRect, AlinharString)
 
                     contAdicional += 1
                     Linha_ += FonteItem.Height + 2
                 ElseIf Linhatexto.Substring(0, 3) = "PC-" Then
-                    Dim caracteres As String = Linhatexto
-                    Dim caracter As String = caracteres.Remove(0, 3)
+                    Dim caracter As String = Linhatexto.Remove(0, 3)
                     Dim FonteItem As Font
-                    Dim TextoTruncado As String = caracter
                     FonteItem = New Font("Arial", TamCodProduto_, FontStyle.Bold, GraphicsUnit.Point)
                     If NegCodProduto_ = "s" Then
                         FonteItem = New Font("Arial", TamCodProduto_, FontStyle.Bold, GraphicsUnit.Point)
@@ -130,16 +125,14 @@ Partial Public Class Form1
                     Dim myBrush As New SolidBrush(System.Drawing.Color.Black)
                     Dim myRect As New RectangleF(e.PageBounds.X, e.PageBounds.Y, LarguraPapel_ - (LarguraPapel_ / 10), e.PageBounds.Height)
 
-                    Dim TextoMudanca As Integer = PrimeiraColuna_
-                    myRect.X += myRect.X + TextoMudanca
+                    myRect.X += myRect.X + PrimeiraColuna_
 
                     myRect.Y += Linha_
-                    e.Graphics.DrawString(TextoTruncado, FonteItem, myBrush, myRect, AlinharString)
+                    e.Graphics.DrawString(caracter, FonteItem, myBrush, myRect, AlinharString)
 
                     Linha_ += FonteItem.Height + 2
                 ElseIf Linhatexto.Substring(0, 3) = "PD-" Then
-                    Dim caracteres As String = Linhatexto
-                    Dim caracter As String = caracteres.Remove(0, 3)
+                    Dim caracter As String = Linhatexto.Remove(0, 3)
                     Dim maisduaslinhas As Integer = 0
                     Dim FonteItem As Font
                     FonteItem = New Font("Arial", TamDescProduto_, FontStyle.Bold, GraphicsUnit.Point)
@@ -175,8 +168,7 @@ Partial Public Class Form1
                     Next
 
                 ElseIf Linhatexto.Substring(0, 3) = "PO-" Then
-                    Dim caracteres As String = Linhatexto
-                    Dim caracter As String = caracteres.Remove(0, 3)
+                    Dim caracter As String = Linhatexto.Remove(0, 3)
                     Dim maisduaslinhas As Integer = 0
                     Dim FonteItem As Font
                     FonteItem = New Font("Arial", TamObsProduto_, FontStyle.Bold, GraphicsUnit.Point)
@@ -206,18 +198,16 @@ Partial Public Class Form1
 
                     Next
                 ElseIf Linhatexto.Substring(0, 3) = "PV-" Then
-                    Dim caracteres As String = Linhatexto
                     ' Spaces are removed before splitting, so "PV-2 / 5,00 / 10,00" yields "2  X
                     ' 5,00   10,00". Fields past the third are ignored.
-                    Dim caracter As String = caracteres.Remove(0, 3).Replace(" ", "")
-                    Dim Qtd As String = caracter.Split("/")(0).ToString()
-                    Dim vlrUn As String = caracter.Split("/")(1).ToString()
-                    Dim vlrTotal As String = caracter.Split("/")(2).ToString()
+                    Dim caracter As String = Linhatexto.Remove(0, 3).Replace(" ", "")
+                    Dim Qtd As String = caracter.Split("/")(0)
+                    Dim vlrUn As String = caracter.Split("/")(1)
+                    Dim vlrTotal As String = caracter.Split("/")(2)
 
                     Dim quant As String = Qtd & "  X  " & vlrUn & "   " & vlrTotal
 
                     Dim FonteItem As Font
-                    Dim TextoTruncado As String = quant
                     FonteItem = New Font("Arial", TamVlrProduto_, FontStyle.Bold, GraphicsUnit.Point)
                     If NegVlrProduto_ = "s" Then
                         FonteItem = New Font("Arial", TamVlrProduto_, FontStyle.Bold, GraphicsUnit.Point)
@@ -237,19 +227,17 @@ Partial Public Class Form1
                     myRect.X += myRect.X
 
                     myRect.Y += Linha_
-                    e.Graphics.DrawString(TextoTruncado, FonteItem, myBrush, myRect, AlinharString)
+                    e.Graphics.DrawString(quant, FonteItem, myBrush, myRect, AlinharString)
 
                     Linha_ += FonteItem.Height + 2
                 Else
-                    Dim TextoTruncado As String = Linhatexto
                     ' Unprefixed text is printed as given with FonteImpressaoLinha, without
                     ' wrapping.
-                    e.Graphics.DrawString(TextoTruncado, FonteImpressaoLinha, Brushes.Black, PrimeiraColuna_, Linha_, New StringFormat)
+                    e.Graphics.DrawString(Linhatexto, FonteImpressaoLinha, Brushes.Black, PrimeiraColuna_, Linha_, New StringFormat)
                     Linha_ += FonteImpressaoLinha.Height + 2
                 End If
             Catch ex As Exception
-                Dim TextoTruncado As String = Linhatexto
-                e.Graphics.DrawString(TextoTruncado, FonteImpressaoLinha, Brushes.Black, PrimeiraColuna_, Linha_, New StringFormat)
+                e.Graphics.DrawString(Linhatexto, FonteImpressaoLinha, Brushes.Black, PrimeiraColuna_, Linha_, New StringFormat)
                 Linha_ += FonteImpressaoLinha.Height + 2
             End Try
 
@@ -323,11 +311,9 @@ Partial Public Class Form1
                     End If
 
                 ElseIf Linhatexto.Substring(0, 3) = "PQ-" Then
-                    Dim caracteres As String = Linhatexto
-                    Dim caracter As String = caracteres.Remove(0, 3)
+                    Dim caracter As String = Linhatexto.Remove(0, 3)
 
                     Dim FonteItem As Font
-                    Dim TextoTruncado As String = caracter
                     FonteItem = New Font("Arial", TamDescProduto_, FontStyle.Bold, GraphicsUnit.Point)
 
                     If NegDescProduto_ = "s" Then
@@ -342,19 +328,16 @@ Partial Public Class Form1
                     Dim myBrush As New SolidBrush(System.Drawing.Color.Black)
                     Dim myRect As New RectangleF(e.PageBounds.X, e.PageBounds.Y, LarguraPapel_ - (LarguraPapel_ / 10), e.PageBounds.Height)
 
-                    Dim TextoMudanca As Integer = PrimeiraColuna_
-                    myRect.X += myRect.X + TextoMudanca
+                    myRect.X += myRect.X + PrimeiraColuna_
 
                     myRect.Y += Linha_
-                    e.Graphics.DrawString(TextoTruncado, FonteItem, myBrush, myRect, AlinharString)
+                    e.Graphics.DrawString(caracter, FonteItem, myBrush, myRect, AlinharString)
 
                     contAdicional += 1
                     Linha_ += FonteItem.Height + 2
                 ElseIf Linhatexto.Substring(0, 3) = "PC-" Then
-                    Dim caracteres As String = Linhatexto
-                    Dim caracter As String = caracteres.Remove(0, 3)
+                    Dim caracter As String = Linhatexto.Remove(0, 3)
                     Dim FonteItem As Font
-                    Dim TextoTruncado As String = caracter
                     FonteItem = New Font("Arial", TamCodProduto_, FontStyle.Bold, GraphicsUnit.Point)
                     If NegCodProduto_ = "s" Then
                         FonteItem = New Font("Arial", TamCodProduto_, FontStyle.Bold, GraphicsUnit.Point)
@@ -367,16 +350,14 @@ Partial Public Class Form1
                     Dim myBrush As New SolidBrush(System.Drawing.Color.Black)
                     Dim myRect As New RectangleF(e.PageBounds.X, e.PageBounds.Y, LarguraPapel_ - (LarguraPapel_ / 10), e.PageBounds.Height)
 
-                    Dim TextoMudanca As Integer = PrimeiraColuna_
-                    myRect.X += myRect.X + TextoMudanca
+                    myRect.X += myRect.X + PrimeiraColuna_
 
                     myRect.Y += Linha_
-                    e.Graphics.DrawString(TextoTruncado, FonteItem, myBrush, myRect, AlinharString)
+                    e.Graphics.DrawString(caracter, FonteItem, myBrush, myRect, AlinharString)
 
                     Linha_ += FonteItem.Height + 2
                 ElseIf Linhatexto.Substring(0, 3) = "PD-" Then
-                    Dim caracteres As String = Linhatexto
-                    Dim caracter As String = caracteres.Remove(0, 3)
+                    Dim caracter As String = Linhatexto.Remove(0, 3)
                     Dim maisduaslinhas As Integer = 0
                     Dim FonteItem As Font
                     FonteItem = New Font("Arial", TamDescProduto_, FontStyle.Bold, GraphicsUnit.Point)
@@ -407,8 +388,7 @@ Partial Public Class Form1
                     Next
 
                 ElseIf Linhatexto.Substring(0, 3) = "PO-" Then
-                    Dim caracteres As String = Linhatexto
-                    Dim caracter As String = caracteres.Remove(0, 3)
+                    Dim caracter As String = Linhatexto.Remove(0, 3)
                     Dim maisduaslinhas As Integer = 0
                     Dim FonteItem As Font
                     FonteItem = New Font("Arial", TamObsProduto_, FontStyle.Bold, GraphicsUnit.Point)
@@ -437,18 +417,16 @@ Partial Public Class Form1
 
                     Next
                 ElseIf Linhatexto.Substring(0, 3) = "PV-" Then
-                    Dim caracteres As String = Linhatexto
                     ' Needs at least three "/" fields after the spaces are removed; fewer throws
                     ' and the raw line is printed by the inner Catch.
-                    Dim caracter As String = caracteres.Remove(0, 3).Replace(" ", "")
-                    Dim Qtd As String = caracter.Split("/")(0).ToString()
-                    Dim vlrUn As String = caracter.Split("/")(1).ToString()
-                    Dim vlrTotal As String = caracter.Split("/")(2).ToString()
+                    Dim caracter As String = Linhatexto.Remove(0, 3).Replace(" ", "")
+                    Dim Qtd As String = caracter.Split("/")(0)
+                    Dim vlrUn As String = caracter.Split("/")(1)
+                    Dim vlrTotal As String = caracter.Split("/")(2)
 
                     Dim quant As String = Qtd & "  X  " & vlrUn & "   " & vlrTotal
 
                     Dim FonteItem As Font
-                    Dim TextoTruncado As String = quant
                     FonteItem = New Font("Arial", TamVlrProduto_, FontStyle.Bold, GraphicsUnit.Point)
                     If NegVlrProduto_ = "s" Then
                         FonteItem = New Font("Arial", TamVlrProduto_, FontStyle.Bold, GraphicsUnit.Point)
@@ -464,17 +442,15 @@ Partial Public Class Form1
                     myRect.X += myRect.X
 
                     myRect.Y += Linha_
-                    e.Graphics.DrawString(TextoTruncado, FonteItem, myBrush, myRect, AlinharString)
+                    e.Graphics.DrawString(quant, FonteItem, myBrush, myRect, AlinharString)
 
                     Linha_ += FonteItem.Height + 2
                 Else
-                    Dim TextoTruncado As String = Linhatexto
-                    e.Graphics.DrawString(TextoTruncado, FonteImpressaoLinha, Brushes.Black, PrimeiraColuna_, Linha_, New StringFormat)
+                    e.Graphics.DrawString(Linhatexto, FonteImpressaoLinha, Brushes.Black, PrimeiraColuna_, Linha_, New StringFormat)
                     Linha_ += FonteImpressaoLinha.Height + 2
                 End If
             Catch ex As Exception
-                Dim TextoTruncado As String = Linhatexto
-                e.Graphics.DrawString(TextoTruncado, FonteImpressaoLinha, Brushes.Black, PrimeiraColuna_, Linha_, New StringFormat)
+                e.Graphics.DrawString(Linhatexto, FonteImpressaoLinha, Brushes.Black, PrimeiraColuna_, Linha_, New StringFormat)
                 Linha_ += FonteImpressaoLinha.Height + 2
             End Try
 

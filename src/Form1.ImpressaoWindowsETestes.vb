@@ -18,7 +18,7 @@ Partial Public Class Form1
     Public Function LimitarQuararentaLetraLinha(ByVal EntradaTexto, ByVal QuantidadeColuna)
         ''LIMITA CARACTERES POR COLUNA PARA CUPOM TÉRMICO'''''''''''''
         Dim ResultadoFinal = ""
-        Dim QuantidadeColuna_ As Integer = QuantidadeColuna
+        Dim LimiteColunas As Integer = QuantidadeColuna
         Try
             Dim VariosTexto = ""
             Dim TextoOrigem As String = EntradaTexto
@@ -37,11 +37,11 @@ Partial Public Class Form1
                 Dim Modificar_Linha As String = Item_Original
                 Dim Texto_Integro As String = Item_Original
                 Dim Quantidade As Integer = 0
-                ' Each source line is cut into chunks of QuantidadeColuna_ characters joined by CR
+                ' Each source line is cut into chunks of LimiteColunas characters joined by CR
                 ' LF. For example, with 38 columns a 90-character line becomes 38 + 38 + 14.
-                If Modificar_Linha.Length >= QuantidadeColuna_ Then
-                    Texto_Integro = Item_Original.Substring(0, QuantidadeColuna_)
-                    Modificar_Linha = Item_Original.Remove(0, QuantidadeColuna_)
+                If Modificar_Linha.Length >= LimiteColunas Then
+                    Texto_Integro = Item_Original.Substring(0, LimiteColunas)
+                    Modificar_Linha = Item_Original.Remove(0, LimiteColunas)
                 Else
                     ' A line shorter than the width is kept whole. An empty line stays empty and
                     ' still adds a line break when joined.
@@ -56,9 +56,9 @@ Partial Public Class Form1
                 Do
                     Quantidade = Modificar_Linha.Length
                     If Quantidade > 0 Then
-                        If Quantidade >= QuantidadeColuna_ Then
-                            Dim Pedaco_Linha As String = Modificar_Linha.Substring(0, QuantidadeColuna_)
-                            Modificar_Linha = Modificar_Linha.Remove(0, QuantidadeColuna_)
+                        If Quantidade >= LimiteColunas Then
+                            Dim Pedaco_Linha As String = Modificar_Linha.Substring(0, LimiteColunas)
+                            Modificar_Linha = Modificar_Linha.Remove(0, LimiteColunas)
                             If Montando_Coluna = "" Then
                                 Montando_Coluna = Pedaco_Linha
                             Else
@@ -78,7 +78,7 @@ Partial Public Class Form1
                     End If
 
                     Quantidade = Modificar_Linha.Length
-                Loop Until Quantidade = 0 Or QuantidadeColuna_ <= 0
+                Loop Until Quantidade = 0 Or LimiteColunas <= 0
                 If VariosTexto = "" Then
                     VariosTexto = Montando_Coluna
                 Else

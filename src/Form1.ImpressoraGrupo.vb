@@ -45,11 +45,9 @@ Partial Public Class Form1
         If CheckBoxNegVlrProduto.Checked = True Then
             NegVlrProduto = "s"
         End If
-        ' This local hides the form field of the same name, so the field read when printing is not
-        ' changed here.
-        Dim ComandoCorte_ As String = ""
+        Dim ComandoCorte As String = ""
         If cbxCorteAuxiliar.Checked = True Then
-            ComandoCorte_ = "s"
+            ComandoCorte = "s"
         End If
 
         strCmdSalvar = " UPDATE tblGrupoProduto SET 
@@ -92,7 +90,7 @@ Partial Public Class Form1
         Cmd.Parameters.AddWithValue("@NegVlrProduto", NegVlrProduto)
         Cmd.Parameters.AddWithValue("@SaltoCorte", txtSaltoCorte.Text)
         Cmd.Parameters.AddWithValue("@ModeloImpressoraCorte", cbxImpressoraGrupo.Text)
-        Cmd.Parameters.AddWithValue("@ComandoCorte", ComandoCorte_)
+        Cmd.Parameters.AddWithValue("@ComandoCorte", ComandoCorte)
         Cmd.Parameters.AddWithValue("@Grupo", Grupo & "")
         Try
             con.Open()
@@ -327,12 +325,11 @@ isnull( ComandoCorte, '') as ComandoCorte
             IniciarFontes()
             Dim CodProduto As String = ""
             Dim LinhaTexto As Integer = 0 'variavel de linha no texto de impressao
-            Dim texto As String = _texto
             ' Splitting on vbCr alone leaves the vbLf of each vbCrLf at the start of the next
             ' piece, and that vbLf is stripped below. For example, "cabecalho:" & vbCrLf & "Loja"
             ' & vbCrLf gives "cabecalho:", vbLf & "Loja" and vbLf. Text broken only by vbLf stays
             ' one piece, and its lines are joined together.
-            Dim linha As String() = texto.Split(vbCr)
+            Dim linha As String() = _texto.Split(vbCr)
             For Each s2 As String In linha
                 ' A line that throws is skipped and the rest still print. The outer Catch only
                 ' sees errors raised outside this loop.

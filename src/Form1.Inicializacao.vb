@@ -196,8 +196,6 @@ isnull( NegVlrProduto, '') as NegVlrProduto
         Dim codConfig As Integer = 1
 
         Dim strCon As String = "server = " & My.Settings.Local_Servidor & ";database = " & My.Settings.Nome_Banco & ";uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & ""
-        Dim strCon3 As String = "server = " & My.Settings.Local_Servidor & ";database = " & My.Settings.Nome_Banco & ";
-        uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & ""
         ' Always reads the company with code 1.
         Dim sql As String = "SELECT top 1 RasaoSocial, CnpjEmpresa FROM tblDadosEmpresa  (NOLOCK) where CodigoEmpresa ='" & codConfig & "'"
         Dim con As New SqlConnection(strCon)
@@ -236,7 +234,7 @@ isnull( NegVlrProduto, '') as NegVlrProduto
         End Try
         Return True
     End Function
-    Private Function AlpicattivoEmUso()
+    Private Function AplicativoEmUso()
         Try
             Dim Repeticoes As Integer
             Repeticoes = 0
@@ -334,7 +332,7 @@ isnull( NegVlrProduto, '') as NegVlrProduto
 
     End Sub
     Public Function iniciarBanco()
-        If IniciarSQL.CarregarBancosEncontrados() Then
+        If IniciarSQL.ConectarServidorBanco() Then
             carregarNumCadCaixa()
             BuscarConfiguracaoGeral.CarregarConfiguracoesTextBoxPDV()
             carregarConfiguracoesApp()

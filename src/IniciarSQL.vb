@@ -3,7 +3,7 @@ Imports System.ServiceProcess
 Module IniciarSQL
 
     Dim logado As Boolean
-    Dim strCon As String = "server = " & My.Settings.Local_Servidor & ";database = " & My.Settings.Nome_Banco & "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & "" & ""
+    Dim strCon As String = "server = " & My.Settings.Local_Servidor & ";database = " & My.Settings.Nome_Banco & "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & ""
     Dim con As New SqlClient.SqlConnection(strCon)
     Dim Cmd As SqlClient.SqlCommand
     Dim dr As SqlClient.SqlDataReader
@@ -13,7 +13,7 @@ Module IniciarSQL
     Dim versaoAtualBanco As String = "01.01.0002"
     Dim mySC As ServiceProcess.ServiceController
 
-    Function teste()
+    Function IniciarServicoSqlServer()
         mySC = New ServiceProcess.ServiceController("MSSQLSERVER")
         If mySC.Status.Equals(ServiceProcess.ServiceControllerStatus.Stopped) Or
                      mySC.Status.Equals(ServiceProcess.ServiceControllerStatus.StopPending) Then
@@ -47,9 +47,9 @@ Module IniciarSQL
         Return True
     End Function
 
-    Public Function CarregarBancosEncontrados()
-        Dim CorrigiarStr1 As String = "server = " & My.Settings.Local_Servidor & "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & "" & ""
-        Dim cn2 As New SqlClient.SqlConnection(CorrigiarStr1)
+    Public Function ConectarServidorBanco()
+        Dim strConServidor As String = "server = " & My.Settings.Local_Servidor & "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & ""
+        Dim cn2 As New SqlClient.SqlConnection(strConServidor)
 
         Try
             cn2.Open()
