@@ -1,6 +1,6 @@
 Imports System.IO 'Utilizamos para Arquivos
-Imports System.Drawing.Printing 'Necess√°rio para manipular impressoras
-Imports System.IO.StringReader 'Baixa na mem√≥ria o conte√∫do do arquivo texto para ser lido, assim n√£o altera o arquivo original
+Imports System.Drawing.Printing 'Necessário para manipular impressoras
+Imports System.IO.StringReader 'Baixa na memória o conteúdo do arquivo texto para ser lido, assim não altera o arquivo original
 Imports System.Text 'Utilizado para informar a Linguagem 
 Imports System.Drawing.Font 'Utilizamos para definir a fonte/tamanho que vamos utilizar
 Imports System.Drawing.Drawing2D

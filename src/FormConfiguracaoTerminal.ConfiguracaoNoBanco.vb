@@ -85,7 +85,6 @@ Partial Public Class FormConfiguracaoTerminal
         ' NOLOCK reads without waiting for locks, so a row being saved at the same time may be
         ' missed or read before it is committed.
         Dim strComando As String = "select*From tblConfiguracaoTerminal  (NOLOCK) where NomePcTerminal=@NomePcTerminal"
-        Dim strConsultaExat As New AutoCompleteStringCollection
         con = New SqlConnection(strcon)
         cmd = New SqlCommand(strComando, con)
         cmd.Parameters.AddWithValue("@NomePcTerminal", If(nomePc, ""))
@@ -189,8 +188,7 @@ Partial Public Class FormConfiguracaoTerminal
     ''' </summary>
     Private Function alterarConfiguracaoTerminal()
         Try
-            Dim dataJunta = Now()
-            Dim teste As String = dataJunta.ToString("yyy-MM-dd HH:mm:ss")
+            Dim dataHora As String = Now().ToString("yyy-MM-dd HH:mm:ss")
             strCmdSalvar = "UPDATE tblConfiguracaoTerminal set DataAlteracao=@DataAlteracao,
     UsarSat=@UsarSat,ModeloEquipamentoSat=@ModeloEquipamentoSat,
     ModeloImpressoraSat=@ModeloImpressoraSat,MensAlerta=@MensAlerta,
@@ -227,7 +225,7 @@ Partial Public Class FormConfiguracaoTerminal
             ' inner Try when opening or executing, and by the outer Catch for anything else.
             con = New SqlConnection(strcon)
             cmd = New SqlCommand(strCmdSalvar, con)
-            cmd.Parameters.AddWithValue("@DataAlteracao", teste)
+            cmd.Parameters.AddWithValue("@DataAlteracao", dataHora)
             cmd.Parameters.AddWithValue("@UsarSat", cbxUsarSat.Text)
             cmd.Parameters.AddWithValue("@ModeloEquipamentoSat", cbxModeloSat.Text)
             cmd.Parameters.AddWithValue("@ModeloImpressoraSat", cbxImpressoraSat.Text)
@@ -288,7 +286,6 @@ Partial Public Class FormConfiguracaoTerminal
                 Return False
             Finally
                 con.Dispose()
-                con.Dispose()
             End Try
         Catch
             RegistrosdeFalhas("Não foi possivel salvar as configurações de terminal, verifique todos os campos!")
@@ -323,8 +320,7 @@ Partial Public Class FormConfiguracaoTerminal
         Return False
     End Function
     Private Function gravarConfiguracaoTerminal()
-        Dim dataJunta = Now()
-        Dim teste As String = dataJunta.ToString("yyy-MM-dd HH:mm:ss")
+        Dim dataHora As String = Now().ToString("yyy-MM-dd HH:mm:ss")
 
         ConsultarNumero()
         gerar_Id_Unica("tblConfiguracaoTerminal")
@@ -377,8 +373,8 @@ Partial Public Class FormConfiguracaoTerminal
         ' The code is the number of terminals already stored plus one. With no row yet, COUNT(*)
         ' is 0, so the code is "1". With two rows, it is "3".
         cmd.Parameters.AddWithValue("@CodigoTerminal", CStr(NumeroCaixa))
-        cmd.Parameters.AddWithValue("@DataVenda", teste)
-        cmd.Parameters.AddWithValue("@DataAlteracao", teste)
+        cmd.Parameters.AddWithValue("@DataVenda", dataHora)
+        cmd.Parameters.AddWithValue("@DataAlteracao", dataHora)
         cmd.Parameters.AddWithValue("@NomePcTerminal", If(nomePc, ""))
         cmd.Parameters.AddWithValue("@UsarSat", cbxUsarSat.Text)
         cmd.Parameters.AddWithValue("@ModeloEquipamentoSat", cbxModeloSat.Text)
@@ -443,7 +439,6 @@ Partial Public Class FormConfiguracaoTerminal
             RegistrosdeFalhas("Não foi possivel conectar ao banco de dados, erro:" & Environment.NewLine & ex.ToString)
             Return False
         Finally
-            con.Dispose()
             con.Dispose()
         End Try
     End Function

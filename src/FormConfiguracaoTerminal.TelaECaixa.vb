@@ -210,11 +210,9 @@ Partial Public Class FormConfiguracaoTerminal
 
             Finally
                 con.Dispose()
-                con.Dispose()
 
             End Try
             RegistrosdeFalhas("Caixa Alterado com Sucesso!")
-            con.Dispose()
             con.Dispose()
 
 
@@ -255,7 +253,6 @@ Partial Public Class FormConfiguracaoTerminal
             End Try
             RegistrosdeFalhas("Caixa Gravado com Sucesso!")
             My.Settings.NumCadCaixa = txtNumeroCadastroCaixa.Text
-            con.Dispose()
             con.Dispose()
         End If
 
@@ -405,10 +402,6 @@ Partial Public Class FormConfiguracaoTerminal
 
         Try
             str = txt.Text.Replace(",", "").Replace(".", "")
-
-            If str.Equals("") Then
-                str = ""
-            End If
 
             str = str.PadLeft(3, "0")
             ' Only one leading zero is dropped when there are more than 3 digits: "0123" becomes

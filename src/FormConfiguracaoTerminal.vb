@@ -75,7 +75,7 @@ Partial Public Class FormConfiguracaoTerminal
     Friend WithEvents txtRodape As System.Windows.Forms.TextBox
     Friend WithEvents txtRodapeCupom As System.Windows.Forms.TextBox
 
-#Region "inicializaﾃｧao das variaveis"
+#Region "inicializaçao das variaveis"
 
     ''' <summary>
     ''' These class-level Dim fields are Private and shared by every method of the form. A

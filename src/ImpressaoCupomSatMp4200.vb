@@ -243,8 +243,7 @@ Module ImpressaoCupomSatMp4200
     Private Function imprimirCodigoBarras(ByVal codigobarras)
 
 
-        Dim str2 As String = codigobarras
-        iRetorno = ImprimeCodigoBarrasCODE128(str2)
+        iRetorno = ImprimeCodigoBarrasCODE128(codigobarras)
         Return False
     End Function
 
@@ -290,33 +289,19 @@ Module ImpressaoCupomSatMp4200
     Private Function comandosAcoes(ByVal comandosolicitado)
         Try
             If comandosolicitado = "AbrirGaveta" Then
-                Dim numero1 As Integer = 27
-
-                Dim numero2 As Integer = 118
-
-                Dim numero3 As Integer = 140
-
-                Dim str = Convert.ToChar(numero1) & Convert.ToChar(numero2) & Convert.ToChar(numero3)
+                Dim str = Convert.ToChar(27) & Convert.ToChar(118) & Convert.ToChar(140)
 
                 iRetorno = ComandoTX(str, str.Length)
             ElseIf comandosolicitado = "SaltoLinha" Then
-                Dim str = Chr(13) & Chr(10)
+                Dim str = vbCrLf
 
                 iRetorno = ComandoTX(str, str.Length)
             ElseIf comandosolicitado = "GuilhotinhaParcial" Then
-                Dim numero1 As Integer = 27
-
-                Dim numero2 As Integer = 109
-
-                Dim str = Convert.ToChar(numero1) & Convert.ToChar(numero2)
+                Dim str = Convert.ToChar(27) & Convert.ToChar(109)
 
                 iRetorno = ComandoTX(str, str.Length)
             ElseIf comandosolicitado = "GuilhotinhaTotal" Then
-                Dim numero1 As Integer = 27
-
-                Dim numero2 As Integer = 119
-
-                Dim str = Convert.ToChar(numero1) & Convert.ToChar(numero2)
+                Dim str = Convert.ToChar(27) & Convert.ToChar(119)
 
                 iRetorno = ComandoTX(str, str.Length)
             End If
@@ -337,8 +322,8 @@ Module ImpressaoCupomSatMp4200
         Dim lMargemEsquerda As Integer = 0
 
 
-        cText = System.Convert.ToInt32("53")
-        hText = System.Convert.ToInt32("1")
+        cText = 53
+        hText = 1
         lMargemEsquerda = 0
 
         lTamanho = 0

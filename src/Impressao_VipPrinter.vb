@@ -81,8 +81,8 @@ Module Impressao_VipPrinter
             Dim HeightAntigo As Integer = LogoPadraoVipPrinter.Height
             'Novas Dimensões
             'Redimensiono as fotos para não ficarem gigantes
-            Dim WidthNovo As Integer = Integer.Parse("200")
-            Dim HeightNovo As Integer = Integer.Parse("200")
+            Dim WidthNovo As Integer = 200
+            Dim HeightNovo As Integer = 200
 
             Using Bmp As New Bitmap(WidthNovo, HeightNovo)
                 ' These three points are the upper-left, upper-right and lower-left corners of the
@@ -95,8 +95,8 @@ Module Impressao_VipPrinter
                 End Using
 
                 'Ajustar as folhas e a resolução da imagem conforme novas dimensões
-                Dim horizontalResolution As Single = Single.Parse("96")
-                Dim verticalResolution As Single = Single.Parse("96")
+                Dim horizontalResolution As Single = 96
+                Dim verticalResolution As Single = 96
 
                 ' At 96 dpi, 200 pixels is about 2.08 inches.
                 Bmp.SetResolution(horizontalResolution, verticalResolution)
@@ -126,11 +126,10 @@ Module Impressao_VipPrinter
             If ModeloImpressao = "Bematech MP-4200" Then SelecionarModeloImpressora = "Bematech" : Exit Function
             If ModeloImpressao = "Bematech MP-2500" Then SelecionarModeloImpressora = "Bematech" : Exit Function
             '--------------------------------------------------------------------------------------------
-            If ModeloImpressao = "MP 20 CI" Or ModeloImpressao = "MP 20 MI" Or ModeloImpressao = "MP 2000 CI" Or ModeloImpressao = "MP 2000 TH" Or ModeloImpressao = "MP 2100 TH" Or ModeloImpressao = "MP 2100 TH" Or ModeloImpressao = "MP 4000 TH" Then SelecionarModeloImpressora = "Bematech" : Exit Function
+            If ModeloImpressao = "MP 20 CI" Or ModeloImpressao = "MP 20 MI" Or ModeloImpressao = "MP 2000 CI" Or ModeloImpressao = "MP 2000 TH" Or ModeloImpressao = "MP 2100 TH" Or ModeloImpressao = "MP 4000 TH" Then SelecionarModeloImpressora = "Bematech" : Exit Function
 
         Catch ex As System.Exception
         End Try
-        Exit Function
     End Function
     ''' <summary>
     ''' Any value other than "Bematech" or "Daruma" prints with the Epson type.
@@ -172,9 +171,9 @@ Module Impressao_VipPrinter
                 Then
                 If System.IO.File.Exists(Caminhotexto.ToString) = True _
                     Then
-                    Dim myFile3 As New IO.StreamReader(Caminhotexto.ToString)
-                    CorpoImpressao = myFile3.ReadToEnd()
-                    myFile3.Close()
+                    Dim leitor As New IO.StreamReader(Caminhotexto.ToString)
+                    CorpoImpressao = leitor.ReadToEnd()
+                    leitor.Close()
                 End If
             End If
 
@@ -257,8 +256,6 @@ Module Impressao_VipPrinter
             Return False
 
         End Try
-
-        Exit Function
 
     End Function
 End Module

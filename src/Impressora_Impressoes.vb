@@ -4,12 +4,11 @@ Module Impressora_Impressoes
 
     Function Impressoras_X_Qtd_Impressao(ByVal Impressora, ByVal ModeloImpressora)
         Try
-            Dim IMP1 As String = Impressora
-            Dim REsult2Id() As String
-            REsult2Id = IMP1.Split(",")
-            For Each cod2Id As String In REsult2Id
-                Dim Aquii As String = cod2Id
-                Dim Aquiresutl = Aquii.Split("/")
+            Dim ListaImpressoras As String = Impressora
+            Dim ConfiguracoesGrupo() As String
+            ConfiguracoesGrupo = ListaImpressoras.Split(",")
+            For Each ConfiguracaoGrupo As String In ConfiguracoesGrupo
+                Dim Campos = ConfiguracaoGrupo.Split("/")
                 Dim Grupo As Integer = 0
                 Dim Impressora1 As String = ""
                 Dim ModeloImpressora1 As String = ""
@@ -17,7 +16,7 @@ Module Impressora_Impressoes
                 Dim TamCaixa As String = ""
                 Dim VerificaGrupoAmbiente As String = ""
                 Dim Contaa As Integer = 0
-                For Each codBusca As String In Aquiresutl
+                For Each codBusca As String In Campos
 
                     If Grupo = 0 Then
                         Dim verificarambiente = codBusca.ToString.Count

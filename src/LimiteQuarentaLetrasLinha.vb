@@ -69,8 +69,7 @@ Module LimiteQuarentaLetrasLinha
             Return Texto_Padrao
         End If
 
-        Dim VerificaQtd_Numero As Integer = QuantidadeLimite
-        Dim Qtd As Integer = VerificaQtd_Numero
+        Dim Qtd As Integer = QuantidadeLimite
         ' With no characters per line nothing would be taken from the text on each pass.
         If Qtd < 1 Then Return Texto_Padrao
 
@@ -137,8 +136,7 @@ Module LimiteQuarentaLetrasLinha
             Return Texto_Padrao
         End If
 
-        Dim VerificaQtd_Numero As Integer = QuantidadeLimite
-        Dim Qtd As Integer = VerificaQtd_Numero
+        Dim Qtd As Integer = QuantidadeLimite
         ' With no characters per line nothing would be taken from the text on each pass.
         If Qtd < 1 Then Return Texto_Padrao
 

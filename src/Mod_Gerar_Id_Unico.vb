@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Module Mod_Gerar_Id_Unico
 
 #Region "Código Padrão cadastro Opções"
-    Dim strCon As String = "server = " & My.Settings.Local_Servidor & ";database = " & My.Settings.Nome_Banco & "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & "" & ""
+    Dim strCon As String = "server = " & My.Settings.Local_Servidor & ";database = " & My.Settings.Nome_Banco & "; uid = " & My.Settings.Usuario_Banco & "; pwd = " & My.Settings.Senha_Banco & ""
     Dim nomePc As String = System.Environment.MachineName 'Nome do PC atual
 
     Dim con As SqlClient.SqlConnection
@@ -25,10 +25,10 @@ Module Mod_Gerar_Id_Unico
 #End Region
     Public Function gerar_Id_Unica(tabela)
         DataHoraAtualizacao = DateAndTime.Now.ToString("yyyyMMdd HH:mm:ss.fff")
-        Dim strCmdInsert As String = "SELECT count(*) + 1 as numero FROM " & tabela & " (NOLOCK) " & vbCrLf &
+        Dim strCmdConsulta As String = "SELECT count(*) + 1 as numero FROM " & tabela & " (NOLOCK) " & vbCrLf &
             "            WHERE nomePc = @nomePc"
         con = New SqlClient.SqlConnection(strCon)
-        Cmd = New SqlClient.SqlCommand(strCmdInsert, con)
+        Cmd = New SqlClient.SqlCommand(strCmdConsulta, con)
         Cmd.Parameters.AddWithValue("@nomePc", nomePc)
         Try
             con.Open()

@@ -118,7 +118,7 @@ Public Class RawPrinterHelper
             dwCount = BytesAnsi(pBytes, szString)
 
             ' Send the converted ANSI string to the printer.
-            SendStringToPrinterGrupo = CBool(WritePrinter(hPrinter, pBytes, dwCount, dwWritten))
+            SendStringToPrinterGrupo = WritePrinter(hPrinter, pBytes, dwCount, dwWritten)
             ' The ANSI copy lives in unmanaged memory, and the garbage collector does not release
             ' it, so it is freed right after the write.
             Marshal.FreeCoTaskMem(pBytes)
@@ -144,7 +144,7 @@ Public Class RawPrinterHelper
             dwCount = BytesAnsi(pBytes, szString)
 
             ' Send the converted ANSI string to the printer.
-            SendStringToPrinter = CBool(WritePrinter(hPrinter, pBytes, dwCount, dwWritten))
+            SendStringToPrinter = WritePrinter(hPrinter, pBytes, dwCount, dwWritten)
             Marshal.FreeCoTaskMem(pBytes)
         Else
             SendStringToPrinter = False
@@ -182,7 +182,7 @@ Public Class RawPrinterHelper
             dwCount = szString.Length()
 
             ' Send the bytes to the printer.
-            SendStringToPrinter2 = CBool(WritePrinter(hPrinter, unmanagedPointer, bytes.Length(), dwWritten))
+            SendStringToPrinter2 = WritePrinter(hPrinter, unmanagedPointer, bytes.Length(), dwWritten)
             ' Freed right after the write, on both success and failure.
             Marshal.FreeCoTaskMem(unmanagedPointer)
         Else

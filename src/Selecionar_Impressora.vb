@@ -39,18 +39,14 @@ Module Selecionar_Impressora
                 ordem = "0"
             End If
 
-            Dim CaminhoImpressoraSplit As String = ModeloImpressora
-            Dim ArrayModeloImpressora As String() = CaminhoImpressoraSplit.Split("|")
+            Dim ListaModelos As String = ModeloImpressora
+            Dim ArrayModeloImpressora As String() = ListaModelos.Split("|")
             Dim id As Integer = 0
-            Dim modelo As String = ""
-            Dim ArquitetuteraImp As String = ""
-            Dim FabricanteImp As String = ""
-            Dim robustez As String = ""
 
-            For Each ModeloImpressora_ArquiteturaX As String In ArrayModeloImpressora
+            For Each modelo As String In ArrayModeloImpressora
 
                 If id = ordem Then
-                    ImpressoraCamada = ModeloImpressora_ArquiteturaX
+                    ImpressoraCamada = modelo
                 End If
                 id += 1
             Next
